@@ -1,0 +1,14 @@
+Partial Public Class dlgXYscale
+
+    ''' <summary>
+    ''' All control fields stay Nothing until InitializeComponent has run.
+    ''' </summary>
+    Public Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+    End Sub
+End Class
