@@ -18,7 +18,6 @@ Partial Public Class MainForm1
 
 
 
-    Private oMisc As frmMisc = New frmMisc(Me)
 
 
 

@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports Ivi.Visa
 Imports NationalInstruments.Visa
 
@@ -800,6 +800,26 @@ Public Class frmVISAConn
             Return False
         End If
     End Function
+
+    '檢查連線
+    Public Sub DoCheckConnection(ByVal sResource As String)
+        Try
+            If dev488 IsNot Nothing Then dev488.Dispose()
+            dev488 = VisaRM.Open(sResource)
+            dev488.FormattedIO.WriteLine("*IDN?")
+            Dim sIDN As String = dev488.FormattedIO.ReadLine()
+            DeviceName = GetDeviceName(sIDN)
+            FirmwareVer = GetFirmVer(sIDN)
+            fwVersion = FirmwareVer.Split("."c)
+            bDevConnected = True
+            SetupControlState(True)
+            readTextBox.Text = InsertCommonEscapeSequences(sIDN)
+        Catch ex As Exception
+            bDevConnected = False
+            SetupControlState(False)
+            readTextBox.Text = "Cannot connect " & sResource & ": " & ex.Message
+        End Try
+    End Sub
 
     Private Sub ModelNameComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ModelNameComboBox.SelectedIndexChanged
         ' DeviceName follows the model list only on a selection change. The default text DALVIREN-2100
