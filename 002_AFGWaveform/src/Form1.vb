@@ -818,11 +818,11 @@ Partial Public Class Form1
 
     Private Sub Form1_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            Dim MX, MY As Double
+            Dim MX, MYv As Double
             Try
 
                 MX = MP.PixToCX(e.X)
-                MY = MP.PixToCY(e.Y)
+                MYv = MP.PixToCY(e.Y)
                 ' The current canvas is cloned, so the rubber-band line is drawn over a clean copy
                 ' on each move.
                 preBmp = MP.Mybmp.Clone
@@ -840,11 +840,11 @@ Partial Public Class Form1
                         FillStartX = MouseLastX
                         FillX = MX
                         FillStartY = MouseLastY
-                        FillStopY = MY
+                        FillStopY = MYv
                     Else
                         FillStartX = MX
                         FillX = MouseLastX
-                        FillStartY = MY
+                        FillStartY = MYv
                         FillStopY = MouseLastY
                     End If
                     If FillStartX < EditLeft Then FillStartX = EditLeft
@@ -866,7 +866,7 @@ Partial Public Class Form1
                         PenPts(FillStartX) = FillStartY
                     End If
                     MouseLastX = MX
-                    MouseLastY = MY
+                    MouseLastY = MYv
                     ' Drawing past the used data extends EndPosition, but never past the right
                     ' edge of the view.
                     If MouseLastX > EndPosition Then EndPosition = MouseLastX
@@ -883,8 +883,8 @@ Partial Public Class Form1
                     Dim SelCalcFreq As Double = SelFreq * (4096 / Math.Abs(CycleLen))
                     mdiMain.MeasFreq.Text = FormatNumber(SelCalcFreq, 2, , , TriState.True)
                     mdiMain.MeasPeriod.Text = FormatNumber(1000 / SelCalcFreq, 3, , , TriState.True)
-                    mdiMain.SelectedYStopToolStripTextBox.Text = FormatNumber(CInt(MY), 0, , , TriState.True)
-                    mdiMain.MeasHi.Text = FormatNumber((CInt(MY) / 32767) * CDbl(mdiMain.ExpAmpVpp.Text) / 2, 1, , , TriState.True)
+                    mdiMain.SelectedYStopToolStripTextBox.Text = FormatNumber(CInt(MYv), 0, , , TriState.True)
+                    mdiMain.MeasHi.Text = FormatNumber((CInt(MYv) / 32767) * CDbl(mdiMain.ExpAmpVpp.Text) / 2, 1, , , TriState.True)
                     DrawSelection(g, MP.CXtoPix(MouseDownX), MP.CYtoPix(MouseDownY), e.X, e.Y)
 
                 End If

@@ -19,9 +19,6 @@ Public Class GDSSerialPort
 
     Private ErrMessage As ErrorMessage
     Private TPointCount As Integer
-    Declare Function timeGetTime Lib "winmm.dll" () As Long
-    Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
 
     Private IProductSeries As Integer = SeriesName.GDS1000
     Private IADFullScale As Integer = 100

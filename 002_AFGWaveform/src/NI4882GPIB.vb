@@ -16,8 +16,6 @@ Public Class NI4882GPIB
     ''' <summary>
     ''' VB Long is 64-bit, which matches the counter values these calls fill in.
     ''' </summary>
-    Public Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Public Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
 
 
     Public Sub New()

@@ -20,9 +20,6 @@ Public Class VBCOM
         End Sub
     End Structure
 
-    Declare Function timeGetTime Lib "winmm.dll" () As Long
-    Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
 
     Public Function Connect() As Boolean
         Dim AllUsedPorts() As String

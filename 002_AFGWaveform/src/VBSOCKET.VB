@@ -8,9 +8,6 @@ Imports System.Text
 Public Class VBSOCKET
     Inherits System.Net.Sockets.TcpClient
 
-    Public Declare Function timeGetTime Lib "winmm.dll" () As Long
-    Public Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Public Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
     Private PerformFreq As Long
     Private IConnected As Boolean = False
     Private ErrMessage As ErrorMessage

@@ -55,9 +55,6 @@ Public Class VISAASRL
 #End Region
 
 #Region "Public Declare Function"
-    Declare Function timeGetTime Lib "winmm.dll" () As Long
-    Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
 #End Region
 
 #Region "Property List"

@@ -22,8 +22,6 @@ Public Class VISARAWSOCKET
                 Public Shared Function timeGetTime() As Long
     End Function
 
-    Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
 
     Public Sub New()
     End Sub

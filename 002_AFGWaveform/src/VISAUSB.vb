@@ -6,9 +6,6 @@ Public Class VISAUSB
 
     Inherits Windows.Forms.Control
 
-    Public Declare Function timeGetTime Lib "winmm.dll" () As Long
-    Public Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
-    Public Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
 
     Private _rm As ResourceManager
     Private Property rm() As ResourceManager

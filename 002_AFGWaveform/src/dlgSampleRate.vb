@@ -1,6 +1,6 @@
 Option Compare Text
 Imports System.Drawing.Printing
-Imports ivi = Ivi.Visa.Interop
+Imports Ivi.Visa.Interop
 Imports nivisa = NationalInstruments.Visa
 Imports NationalInstruments
 Imports System

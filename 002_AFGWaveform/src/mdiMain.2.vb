@@ -19,10 +19,10 @@ Partial Public Class mdiMain
     ''' <summary>
     ''' Selects the English message texts; the Chinese texts are used only when this is False.
     ''' </summary>
-    Dim languageOK As Boolean = True
+    Public languageOK As Boolean = True
     Public PageMargin As New Printing.Margins
     Public PageLandscape As Boolean = True
-    Dim modelSelectFlag As Boolean = False
+    Public modelSelectFlag As Boolean = False
 
     Public Sub New()
         ' This call is required by the designer.

@@ -1520,6 +1520,7 @@ Partial Class mdiMain
         Me.CursorVerticalValueToolStripLabel.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.CursorVerticalValueToolStripLabel.Name = "CursorVerticalValueToolStripLabel"
         Me.CursorVerticalValueToolStripLabel.Size = New System.Drawing.Size(50, 22)
+        Me.CursorVerticalValueToolStripLabel.Text = ""
         '
         'ToolStripSeparator24
         '

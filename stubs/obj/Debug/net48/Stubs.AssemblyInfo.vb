@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("Stubs"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+9a3e665ebb58de87881566f1a8ec99f6edd396d0"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+b38c8fdb7e6d140ad09d21b1389ba121b36f600b"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("Stubs"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("Stubs"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 

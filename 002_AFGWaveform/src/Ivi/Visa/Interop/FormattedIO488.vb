@@ -1,4 +1,4 @@
-Namespace Ivi.Visa.Interop
+Namespace Global.Ivi.Visa.Interop
     ''' <summary>
     ''' Has no members; Friend limits its use to this assembly.
     ''' </summary>

@@ -1,0 +1,18 @@
+#!/usr/bin/env bash
+# Builds everything (both programs, stubs/, tests/) and runs the tests under Mono and Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+dotnet build tests/Tests.vbproj -nologo -v q
+home=$(mktemp -d)
+set +e
+HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
+  mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
+  tests/bin/Debug/net48/Tests.dll -parallel none -noshadow -xml "$home/results.xml" "$@"
+rc=$?
+set -e
+python3 - "$home/results.xml" <<'PY'
+import sys, xml.etree.ElementTree as E
+a = E.parse(sys.argv[1]).getroot().find("assembly")
+print(f"{a.get('passed')} passed, {a.get('failed')} failed, {a.get('skipped')} skipped")
+PY
+exit $rc
