@@ -2,12 +2,14 @@
 # Builds everything (both programs, stubs/, tests/) and runs the tests under Mono and Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")"
-dotnet build tests/Tests.vbproj -nologo -v q
+dotnet build tests/Tests.vbproj -nologo -v q -clp:ErrorsOnly
+out=tests/bin/Debug/net48
+# The runner sits beside the programs, so their Application.StartupPath is the folder that holds both.
+cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$out/"
 home=$(mktemp -d)
 set +e
 HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
-  mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
-  tests/bin/Debug/net48/Tests.dll -parallel none -noshadow -xml "$home/results.xml" "$@"
+  mono "$out/xunit.console.exe" "$out/Tests.dll" -parallel none -noshadow -xml "$home/results.xml" "$@"
 rc=$?
 set -e
 python3 - "$home/results.xml" <<'PY'

@@ -12,6 +12,7 @@ Namespace Ivi.Visa
     Public Interface IMessageBasedSession
         Inherits IDisposable
         ReadOnly Property FormattedIO As NationalInstruments.Visa.MessageBasedSession
+        ReadOnly Property RawIO As NationalInstruments.Visa.MessageBasedSession
         Property TerminationCharacterEnabled As Boolean
         ReadOnly Property HardwareInterfaceType As HardwareInterfaceType
         Property TimeoutMilliseconds As Integer
@@ -127,7 +128,7 @@ Namespace NationalInstruments.Visa
             End Get
         End Property
 
-        Public ReadOnly Property RawIO As MessageBasedSession
+        Public ReadOnly Property RawIO As MessageBasedSession Implements IMessageBasedSession.RawIO
             Get
                 Return Me
             End Get

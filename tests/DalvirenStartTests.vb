@@ -1,6 +1,7 @@
 Imports DALVIREN
 
 Public Class DalvirenStartTests
+    Inherits WindowTest
     <Fact>
     Public Sub StartOpensConnectionDialogAndDemoOkOpensMainForm1()
         StartProgram(GetType(frmVISAConn).Assembly)
@@ -17,7 +18,6 @@ Public Class DalvirenStartTests
                       Assert.Equal("DALVIREN-2100", main.DeviceName)
                       Assert.Equal({"Basic", "Sequence", "Simulate"}, main.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text.Trim()).ToArray())
                       Assert.Equal({"File", "Memory", "Status", "Tool", "About"}, main.MenuStrip1.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text.Replace("&", "")).ToArray())
-                      main.Close()
                   End Sub)
     End Sub
 End Class

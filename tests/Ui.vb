@@ -4,11 +4,13 @@ Imports System.Threading
 ''' <summary>
 ''' Drives the programs' windows from a test: a program's own start runs on its own UI thread, steps
 ''' run on the thread that owns the window, and a watcher closes message boxes (answering from
-''' Answers, else OK) and keeps their texts in Messages.
+''' Answers, else OK) and keeps their texts in Messages; file dialogs take the paths in Files.
 ''' </summary>
 Public Module Ui
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Answers As New Queue(Of DialogResult)
+    ''' <summary>Paths a file dialog is answered with, in turn; with none queued it is cancelled. Other common dialogs get OK.</summary>
+    Public ReadOnly Files As New Queue(Of String)
     Private watcher As Timer
     Private host As Form
 
@@ -22,7 +24,7 @@ Public Module Ui
 
     ''' <summary>Creates a window on the shared UI thread and shows it.</summary>
     Public Function Open(Of T As Form)(create As Func(Of T)) As T
-        If host Is Nothing Then
+        If host Is Nothing OrElse host.IsDisposed Then
             Dim ready As New ManualResetEvent(False)
             Dim th As New Thread(Sub()
                                      host = New Form With {.ShowInTaskbar = False}
@@ -42,12 +44,12 @@ Public Module Ui
                                  End Function), T)
     End Function
 
-    ''' <summary>Waits until a visible window of type T is open and returns it.</summary>
+    ''' <summary>Waits until a visible window of type T is open and returns the newest.</summary>
     Public Function Find(Of T As Form)(Optional seconds As Integer = 20) As T
         Watch()
         Dim until = Date.Now.AddSeconds(seconds)
         Do
-            For Each f As Form In OpenForms()
+            For Each f As Form In OpenForms().Reverse()
                 If TypeOf f Is T AndAlso f.Visible Then Return CType(f, T)
             Next
             Thread.Sleep(100)
@@ -81,6 +83,22 @@ Public Module Ui
         Loop
     End Sub
 
+    ''' <summary>Disposes every window but the shared thread's own, and waits until they are gone.</summary>
+    Public Sub CloseAll()
+        For Each f In OpenForms()
+            If f IsNot host AndAlso Not f.IsDisposed Then
+                Try
+                    f.BeginInvoke(Sub() f.Dispose())
+                Catch ex As InvalidOperationException
+                End Try
+            End If
+        Next
+        Dim until = Date.Now.AddSeconds(10)
+        Do While OpenForms().Any(Function(f) f IsNot host) AndAlso Date.Now < until
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
     ''' <summary>A control of the window by its name, private ones included.</summary>
     Public Function Ctl(Of T As Control)(f As Control, name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)
@@ -101,21 +119,59 @@ Public Module Ui
 
     Private Sub Watch()
         If watcher IsNot Nothing Then Return
+        Dim handled As New HashSet(Of Form)
         watcher = New Timer(Sub()
                                 For Each f As Form In OpenForms()
-                                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                                        Dim fld = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                        Dim text = If(fld Is Nothing, "", CStr(fld.GetValue(f)))
+                                    If Not f.Visible OrElse handled.Contains(f) Then Continue For
+                                    Dim kind = f.GetType().Name
+                                    If kind = "MessageBoxForm" Then
+                                        handled.Add(f)
                                         Dim answer = DialogResult.OK
                                         SyncLock Answers
                                             If Answers.Count > 0 Then answer = Answers.Dequeue()
                                         End SyncLock
                                         SyncLock Messages
-                                            Messages.Add(text)
+                                            Messages.Add(CStr(Field(f, "msgbox_text")))
                                         End SyncLock
                                         f.BeginInvoke(Sub() f.DialogResult = answer)
+                                    ElseIf kind = "DialogForm" Then
+                                        handled.Add(f)
+                                        Dim owner = Field(f, "owner")
+                                        Dim file As String = Nothing
+                                        If TypeOf owner Is FileDialog Then
+                                            SyncLock Files
+                                                If Files.Count > 0 Then file = Files.Dequeue()
+                                            End SyncLock
+                                        End If
+                                        f.BeginInvoke(Sub()
+                                                          If file IsNot Nothing Then
+                                                              CType(Field(owner, "fileNameComboBox"), ComboBox).Text = file
+                                                              CType(Field(owner, "openSaveButton"), Button).PerformClick()
+                                                          Else
+                                                              f.DialogResult = If(TypeOf owner Is FileDialog, DialogResult.Cancel, DialogResult.OK)
+                                                          End If
+                                                      End Sub)
                                     End If
                                 Next
                             End Sub, Nothing, 200, 200)
     End Sub
+
+    Private Function Field(o As Object, name As String) As Object
+        Dim t = o.GetType()
+        Do Until t Is Nothing
+            Dim fi = t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+            If fi IsNot Nothing Then Return fi.GetValue(o)
+            t = t.BaseType
+        Loop
+        Return Nothing
+    End Function
 End Module
+
+''' <summary>Base of the tests that open windows: after each test every window is closed.</summary>
+Public MustInherit Class WindowTest
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+    End Sub
+End Class

@@ -464,6 +464,7 @@ Partial Class MainForm1
         'SwitchInit
         '
         Me.SwitchInit.BackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(231, Byte), Integer), CType(CType(212, Byte), Integer))
+        Me.SwitchInit.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SwitchInit.Location = New System.Drawing.Point(656, 47)
         Me.SwitchInit.Name = "SwitchInit"
         Me.SwitchInit.OffColor = System.Drawing.SystemColors.ControlDarkDark

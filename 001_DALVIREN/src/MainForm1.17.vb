@@ -624,6 +624,16 @@ Partial Public Class MainForm1
         Dim Index, iTemp As Integer
 
 
+        ' The points are the 4096 that the waveform editor saved in an .ARB file: a 64-byte header,
+        ' then each point as a big-endian 16-bit value.
+        Dim fArb As New OpenFileDialog With {.Filter = "Arbitrary Waveform File(*.ARB)|*.ARB"}
+        If fArb.ShowDialog() <> DialogResult.OK Then Exit Sub
+        bTemp = File.ReadAllBytes(fArb.FileName)
+        ReDim PtsArray(4095)
+        For i = 0 To 4095
+            PtsArray(i) = BitConverter.ToInt16(New Byte() {bTemp(65 + 2 * i), bTemp(64 + 2 * i)}, 0)
+        Next
+
         Dim fWFSetting As New FrmWaveform("Save Arbitrary Waveform")
         fWFSetting.WaveformNo = Me.txtWaveform.Text
         fWFSetting.ShowDialog()
@@ -642,7 +652,7 @@ Partial Public Class MainForm1
                 Me.txtSendBuffer.Text = ":TRAC:WAV ARB" & Me.txtWaveform.Text.Trim & ",#48192"
 
 
-                ReDim bTemp(8211)
+                ReDim bTemp(Me.txtSendBuffer.Text.Length + 8191)
                 Index = 0
                 ibyte2 = 0
                 ibyte1 = 0
@@ -720,7 +730,10 @@ Partial Public Class MainForm1
             kmsg = 4
             If bFile_exist = False Then
                 Dim oPro As New Process
-                oPro.StartInfo.FileName = Application.StartupPath & "\DALVIREN Arbitrary Waveform.exe"
+                ' The path is joined with the system's separator, so Mono finds the editor's .config
+                ' beside it; started directly, not through the shell, WaitForExit waits for the editor.
+                oPro.StartInfo.FileName = Path.Combine(Application.StartupPath, "DALVIREN Arbitrary Waveform.exe")
+                oPro.StartInfo.UseShellExecute = False
                 ' In test mode the editor gets no arguments. Otherwise it gets "VISA " followed by
                 ' the stored connection string.
                 If bTestMode Then

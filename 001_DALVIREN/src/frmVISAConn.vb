@@ -362,13 +362,13 @@ Public Class frmVISAConn
 
     '-------------------------------------------------'
     '傳送查詢指令
-    Private Function doSend() As Boolean    '0:傳送失敗
+    Private Function doSend(Optional bCmd() As Byte = Nothing) As Boolean    '0:傳送失敗
         doSend = True
 
         Try
-            ' Send the value of the writeTextBox to the device
+            ' Send the given bytes as they are, else the value of the writeTextBox, to the device
             Dim newValue As String = ReplaceCommonEscapeSequences(writeTextBox.Text)
-            dev488.FormattedIO.WriteLine(newValue)
+            If bCmd IsNot Nothing Then dev488.RawIO.Write(bCmd) Else dev488.FormattedIO.WriteLine(newValue)
             iErrCount = 0
         Catch ex As Exception
             ' Only this path increments iErrCount. Every successful send, query or transfer resets
@@ -712,7 +712,7 @@ Public Class frmVISAConn
         Dim oResult As Boolean = False
         If oParent.bTestMode Then Exit Function
         If bDevConnected = True And bCmd.Length > 0 Then
-            sendCmd = doSend()
+            sendCmd = doSend(bCmd)
             If bSendSYSERR Then
 
                 readTextBox.Text = String.Empty         'Clear Read Text
