@@ -249,7 +249,7 @@ Namespace NationalInstruments.Visa
         Public Sub New(name As String)
             Dim target As String = Nothing
             Dim p = name.Split({"::"}, StringSplitOptions.None)
-            If p.Length = 4 AndAlso p(0).ToUpper().StartsWith("TCPIP") AndAlso p(3).ToUpper() = "SOCKET" Then
+            If p.Length = 4 AndAlso p(0).ToUpper().StartsWith("TCPIP") AndAlso p(3).ToUpper() = "SOCKET" AndAlso Not Routes().ContainsKey(name) Then
                 target = p(1) & ":" & p(2)
             ElseIf Not Routes().TryGetValue(name, target) Then
                 Throw New NativeVisaException(NativeErrorCode.ResourceNotFound, name & " is not in VISA_ROUTES")

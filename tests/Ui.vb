@@ -30,7 +30,9 @@ Public Module Ui
                                      host = New Form With {.ShowInTaskbar = False}
                                      Dim h = host.Handle
                                      ready.Set()
-                                     Application.Run()
+                                     Do  ' a main window's Application.Exit ends one loop; the thread goes on serving
+                                         Application.Run()
+                                     Loop
                                  End Sub)
             th.SetApartmentState(ApartmentState.STA)
             th.IsBackground = True
@@ -145,6 +147,10 @@ Public Module Ui
                                         End If
                                         f.BeginInvoke(Sub()
                                                           If file IsNot Nothing Then
+                                                              ' The filter whose pattern ends with the file's extension is chosen first.
+                                                              Dim pats = CType(owner, FileDialog).Filter.Split("|"c).Where(Function(x, i) i Mod 2 = 1).ToList()
+                                                              Dim k = pats.FindIndex(Function(x) x.EndsWith(IO.Path.GetExtension(file), StringComparison.OrdinalIgnoreCase))
+                                                              If k > 0 Then CType(Field(owner, "fileTypeComboBox"), ComboBox).SelectedIndex = k
                                                               CType(Field(owner, "fileNameComboBox"), ComboBox).Text = file
                                                               CType(Field(owner, "openSaveButton"), Button).PerformClick()
                                                           Else

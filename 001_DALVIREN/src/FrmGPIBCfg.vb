@@ -62,7 +62,7 @@ Public Class FrmGPIBCfg
             ' With no button checked this also builds a GPIB string.
             sResourceString = Replace("GPIB::XX::INSTR", "XX", rangeBPIBAddr.Value.ToString)
         End If
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
 
@@ -71,7 +71,7 @@ Public Class FrmGPIBCfg
     ''' or the last OK.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     ''' <summary>

@@ -3,7 +3,8 @@
 ' Listens on 127.0.0.1:<port>, prints every command it receives (binary blocks as "#<block of N bytes>"),
 ' keeps what a command sets ("HEADER value") and answers "HEADER?" with the value last set, else with the
 ' answers file's line "HEADER?=text" (or "HEADER?=@path": that file's bytes, sent as they are), else with
-' an empty line. Commands end at a line feed or ';'. Headers are compared case-insensitively.
+' an empty line. A query with a parameter is first looked up whole in the answers file ("HEADER? MIN=text").
+' Commands end at a line feed or ';'. Headers are compared case-insensitively.
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -20,9 +21,9 @@ Module Instrument
         Identity = args(1)
         If args.Length > 2 Then
             For Each line In File.ReadAllLines(args(2))
-                Dim i = line.IndexOf("?=")
-                If i < 0 Then Continue For
-                Dim v = line.Substring(i + 2)
+                Dim i = line.IndexOf("="c, line.IndexOf("?"c) + 1)
+                If i < 0 OrElse line.IndexOf("?"c) < 0 Then Continue For
+                Dim v = line.Substring(i + 1)
                 Answers(Key(line.Substring(0, i))) = If(v.StartsWith("@"),
                     File.ReadAllBytes(Path.Combine(Path.GetDirectoryName(Path.GetFullPath(args(2))), v.Substring(1))),
                     Latin1.GetBytes(v & vbLf))
@@ -104,7 +105,7 @@ Module Instrument
                 Return
             ElseIf header.ToUpper() = "*IDN?" Then
                 reply = Latin1.GetBytes(Identity & vbLf)
-            ElseIf Not Values.TryGetValue(Key(header), reply) AndAlso Not Answers.TryGetValue(Key(header), reply) Then
+            ElseIf (sp < 0 OrElse Not Answers.TryGetValue(Key(text), reply)) AndAlso Not Values.TryGetValue(Key(header), reply) AndAlso Not Answers.TryGetValue(Key(header), reply) Then
                 reply = {10}
             End If
         End SyncLock
