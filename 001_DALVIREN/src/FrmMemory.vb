@@ -18,15 +18,15 @@ Public Class FrmMemory
         iDo = 1
         ' The control coerces input to 0–9; CInt rounds halves to even, so 2.5 gives 2.
         iMemNo = CInt(rangeMemory.Value)
-        ' Hide rather than Close keeps the form alive, so the caller can still read iMemNo and
-        ' iDo.
-        Me.Hide()
+        ' Closing a form shown with ShowDialog only hides it (and, under Mono, re-enables the
+        ' other windows, which Hide leaves disabled), so the caller can still read iMemNo and iDo.
+        Me.Close()
     End Sub
 
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
         ' iMemNo stays unchanged; check iDo first.
         iDo = 0
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Public Sub New(ByVal Title As String)

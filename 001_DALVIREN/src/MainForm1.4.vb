@@ -375,9 +375,9 @@ Partial Public Class MainForm1
         ' txtSend stays empty when no range button is checked.
         Dim txtSend As String = ""
         If rdoOutRange100.Checked Then
-            txtSend = rdoOutRange100.Text
+            txtSend = "100"
         ElseIf rdoOutRange200.Checked Then
-            txtSend = rdoOutRange200.Text
+            txtSend = "200"
         ElseIf rdoOutRange600.Checked Then
             txtSend = rdoOutRange600.Text
         ElseIf rdoOutRangeAuto.Checked Then
@@ -394,7 +394,7 @@ Partial Public Class MainForm1
                     txtSendBuffer.Text = cmdSetVolRange & " " & "Auto"
                     sVar = "AUTO"
                 Else
-                    ' Val takes the leading number of the button text, so a text starting with 200
+                    ' txtSend holds the range number, so "200"
                     ' sends "R200" and expects "200" back.
                     txtSendBuffer.Text = cmdSetVolRange & " " & "R" & CInt(Val(txtSend)).ToString
                     sVar = CInt(Val(txtSend)).ToString

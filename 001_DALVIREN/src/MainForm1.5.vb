@@ -216,7 +216,7 @@ Partial Public Class MainForm1
             If sVar = "100" Then
                 rdoOutRange100.Checked = True
 
-                sTmp = rdoOutRange100.Text
+                sTmp = "100"
                 Me.cmbRangeSeq.Text = "(LO) 100"
                 Me.lblOutputRangeSim.Text = "(LO) 100"
                 ' The LO range caps the simulated voltages at 175 and HI caps them at 350. AUTO
@@ -227,7 +227,7 @@ Partial Public Class MainForm1
             ElseIf sVar = "200" Then
                 rdoOutRange200.Checked = True
 
-                sTmp = rdoOutRange200.Text
+                sTmp = "200"
                 Me.cmbRangeSeq.Text = "(HI) 200"
                 Me.lblOutputRangeSim.Text = "(HI) 200"
                 Init_Volt_sim.Range = New NationalInstruments.UI.Range(0, 350)

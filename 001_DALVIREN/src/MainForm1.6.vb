@@ -547,21 +547,21 @@ Partial Public Class MainForm1
         End If
 
         'Output Range
-        sVar = oConn.getCmdv(cmdQryVolRange)
+        sVar = oConn.getCmd(cmdQryVolRange)
         sRange = ""
         ' The range reply is matched as exact text. Any other reply leaves all radio buttons as
         ' they were, and the label Tag is set to an empty string.
         If sVar = "100" Then
             rdoOutRange100.Checked = True
-            sRange = rdoOutRange100.Text
+            sRange = "100"
         ElseIf sVar = "200" Then
             rdoOutRange200.Checked = True
-            sRange = rdoOutRange200.Text
+            sRange = "200"
         ElseIf sVar = "AUTO" Then
             rdoOutRangeAuto.Checked = True
             sRange = rdoOutRangeAuto.Text
         End If
-        ' The Tag holds the radio button's caption, not the raw instrument reply.
+        ' The Tag holds the range as the range buttons' handlers keep it: "100", "200" or "AUTO".
         lblOutputRange.Tag = sRange
 
 

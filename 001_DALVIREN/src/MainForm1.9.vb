@@ -68,7 +68,7 @@ Partial Public Class MainForm1
                 Dim rdback_SPHS_Array_Stop As UInt32()
 
                 Dim rdback_Amp_HighArray As UInt32()
-                Dim rdback_Amp_LowArray As UInt32()
+                Dim rdback_Amp_LowArray As Int32()
                 Dim Curren_VARQ_Array As UInt32()
 
                 Dim sys_Checksum As UInt32
@@ -415,7 +415,7 @@ Partial Public Class MainForm1
                     BT_TEMP = br.ReadBytes(4)
                     CalCSUM(BT_TEMP, FileChecksum)
                     Array.Reverse(BT_TEMP)
-                    rdback_Amp_LowArray(I) = BitConverter.ToUInt32(BT_TEMP, 0)
+                    rdback_Amp_LowArray(I) = BitConverter.ToInt32(BT_TEMP, 0)
                 Next
                 ReDim rdback_SPHS_Array_Strt(5)
                 For I = 0 To 5

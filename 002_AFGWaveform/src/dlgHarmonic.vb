@@ -430,7 +430,6 @@ Public Class dlgHarmonic
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
-        Me.Visible = True
 
     End Sub
 

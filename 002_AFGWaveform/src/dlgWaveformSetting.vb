@@ -228,7 +228,6 @@ Public Class dlgWaveformSetting
         Me.DialogResult = DialogResult.OK
         Me.Close()
 
-        Me.Visible = True
 
     End Sub
 

@@ -380,7 +380,7 @@ Partial Public Class mdiMain
         My.Settings.VISAUSBName = VISAUSBDescript
         My.Settings.VBSOCKETIP = VBSOCKETIP
         My.Settings.VISA_Name = VISA_Name
-        Application.Exit()
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
     Private Sub mdiMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
