@@ -373,7 +373,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
-        ' Row 0 gives the column captions; an empty cell gives Nothing. Rows come as Long or Integer.
+        ' Row 0 gives the column captions; an empty cell (or one set to "") gives Nothing. Rows come as Long or Integer.
         Default Public Shadows Property Item(ByVal row As Long, ByVal col As Integer) As Object
             Get
                 If row = 0 Then Return _cols(col).Caption
@@ -381,7 +381,7 @@ Namespace C1.Win.C1FlexGrid
                 Return If(IsDBNull(v), Nothing, v)
             End Get
             Set(ByVal value As Object)
-                If row = 0 Then _cols(col).Caption = Convert.ToString(value) Else Cell(row, col).Value = value
+                If row = 0 Then _cols(col).Caption = Convert.ToString(value) Else Cell(row, col).Value = If(TypeOf value Is String AndAlso value = "", Nothing, value)
             End Set
         End Property
 
