@@ -43,11 +43,6 @@ Public Class DalvirenBasicTests
         Return main
     End Function
 
-    ''' <summary>Raises Activated as a window manager would on focusing the window (Xvfb has none).</summary>
-    Private Shared Sub Activate(f As Form)
-        Run(f, Sub() GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty}))
-    End Sub
-
     ''' <summary>The Basic tab read from the instrument (the first activation runs SetPageIdx(0)).</summary>
     Private Shared Function Basic(inst As Instrument) As MainForm1
         Dim main = Connect(Of MainForm1)(inst)

@@ -12,11 +12,6 @@ Public Class DalvirenConnectionTests
         Return Open(Function() New frmVISAConn)
     End Function
 
-    ''' <summary>Activates a window as a window manager does (Xvfb has none), raising its Activated event.</summary>
-    Private Sub Activate(f As Form)
-        Run(f, Sub() f.GetType().GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty}))
-    End Sub
-
     Private Function Items(conn As frmVISAConn) As String()
         Return Ctl(Of ListBox)(conn, "availableResourcesListBox").Items.Cast(Of String).ToArray()
     End Function

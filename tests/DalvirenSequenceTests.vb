@@ -15,7 +15,7 @@ Public Class DalvirenSequenceTests
         Dim main = Find(Of MainForm1)()
         IO.Directory.CreateDirectory(DataDir)
         ' Xvfb has no window manager to activate the new window; the user's click on it raises Activated.
-        Run(main, Sub() GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {EventArgs.Empty}))
+        Activate(main)
         Return main
     End Function
 

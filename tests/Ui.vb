@@ -101,6 +101,11 @@ Public Module Ui
         Loop
     End Sub
 
+    ''' <summary>Raises Activated as a window manager does on focusing the window (bare Xvfb has none).</summary>
+    Public Sub Activate(f As Form)
+        Run(f, Sub() GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty}))
+    End Sub
+
     ''' <summary>A control of the window by its name, private ones included.</summary>
     Public Function Ctl(Of T As Control)(f As Control, name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)
