@@ -12,22 +12,30 @@ Public Module Ui
     ''' <summary>Paths a file dialog is answered with, in turn; with none queued it is cancelled. Other common dialogs get OK.</summary>
     Public ReadOnly Files As New Queue(Of String)
     Private watcher As Timer
-    Private host As Form
+    Private host As Control
 
-    ''' <summary>Runs a program's entry point, as its start does, on a new UI thread.</summary>
+    ''' <summary>
+    ''' Runs a program's entry point, as its start does, on the one UI thread: Mono's X11 windows deadlock when two
+    ''' threads run message loops at once.
+    ''' </summary>
     Public Sub StartProgram(asm As Assembly, ParamArray args() As String)
-        Dim t As New Thread(Sub() asm.EntryPoint.Invoke(Nothing, New Object() {args}))
-        t.SetApartmentState(ApartmentState.STA)
-        t.IsBackground = True
-        t.Start()
+        UiThread().BeginInvoke(Sub() asm.EntryPoint.Invoke(Nothing, New Object() {args}))
     End Sub
 
-    ''' <summary>Creates a window on the shared UI thread and shows it.</summary>
+    ''' <summary>Creates a window on the UI thread and shows it.</summary>
     Public Function Open(Of T As Form)(create As Func(Of T)) As T
-        If host Is Nothing OrElse host.IsDisposed Then
+        Return CType(UiThread().Invoke(Function()
+                                           Dim f = create()
+                                           f.Show()
+                                           Return f
+                                       End Function), T)
+    End Function
+
+    Private Function UiThread() As Control
+        If host Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim th As New Thread(Sub()
-                                     host = New Form With {.ShowInTaskbar = False}
+                                     host = New Control  ' no window of its own, so Application.Exit leaves it
                                      Dim h = host.Handle
                                      ready.Set()
                                      Do  ' a main window's Application.Exit ends one loop; the thread goes on serving
@@ -39,11 +47,7 @@ Public Module Ui
             th.Start()
             ready.WaitOne()
         End If
-        Return CType(host.Invoke(Function()
-                                     Dim f = create()
-                                     f.Show()
-                                     Return f
-                                 End Function), T)
+        Return host
     End Function
 
     ''' <summary>Waits until a visible window of type T is open and returns the newest.</summary>
@@ -85,10 +89,10 @@ Public Module Ui
         Loop
     End Sub
 
-    ''' <summary>Disposes every window but the shared thread's own, and waits until they are gone.</summary>
+    ''' <summary>Disposes every window and waits until they are gone.</summary>
     Public Sub CloseAll()
         For Each f In OpenForms()
-            If f IsNot host AndAlso Not f.IsDisposed Then
+            If Not f.IsDisposed Then
                 Try
                     f.BeginInvoke(Sub() f.Dispose())
                 Catch ex As InvalidOperationException
@@ -96,7 +100,7 @@ Public Module Ui
             End If
         Next
         Dim until = Date.Now.AddSeconds(10)
-        Do While OpenForms().Any(Function(f) f IsNot host) AndAlso Date.Now < until
+        Do While OpenForms().Any() AndAlso Date.Now < until
             Thread.Sleep(100)
         Loop
     End Sub
