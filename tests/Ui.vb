@@ -132,6 +132,7 @@ Public Module Ui
         If watcher IsNot Nothing Then Return
         Dim handled As New HashSet(Of Form)
         watcher = New Timer(Sub()
+                                handled.RemoveWhere(Function(h) Not h.Visible)  ' a dialog shown again (one SaveFileDialog) is answered again
                                 For Each f As Form In OpenForms()
                                     If Not f.Visible OrElse handled.Contains(f) Then Continue For
                                     Dim kind = f.GetType().Name

@@ -442,7 +442,8 @@ Public Class dlgHarmonic
 
     Private Sub picPreviewWaveform_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles picPreviewWaveform.Paint
 
-        e.Graphics.DrawImage(MP.Mybmp, 0, 0)
+        ' Mono may still paint the box after FormClosing has released MP.
+        If MP IsNot Nothing Then e.Graphics.DrawImage(MP.Mybmp, 0, 0)
 
     End Sub
 

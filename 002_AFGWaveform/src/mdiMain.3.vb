@@ -425,7 +425,7 @@ Partial Public Class mdiMain
                     ' It leaves out the bytes skipped by Seek and the checksum itself.
                     CalCSUM_Reset(FileChecksum)
 
-                    LTAG = "DALVIREN-2000"
+                    LTAG = "DALVIREN" ' the 8-byte tag the 12-byte type field and its 4-byte gap below hold
                     ' BinaryWriter's default encoding is UTF-8, so these ASCII characters take one
                     ' byte each and match the bytes summed from UTF8.GetBytes above.
                     OutF.Write(LTAG.ToCharArray)
