@@ -20,7 +20,7 @@ Public Class DalvirenArbTests
         Dim arb = IO.Path.GetTempFileName() & ".ARB"
         Dim bytes(64 + 8192 + 3) As Byte
         For i = 0 To 4095
-            Dim v = BitConverter.GetBytes(CShort(i * 16 - 32768 + 1))
+            Dim v = BitConverter.GetBytes(If(i = 0, -256S, CShort(i * 16 - 32768 + 1)))
             bytes(64 + 2 * i) = v(1)
             bytes(65 + 2 * i) = v(0)
         Next

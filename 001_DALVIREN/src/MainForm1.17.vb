@@ -668,7 +668,7 @@ Partial Public Class MainForm1
                     If PtsArray(i) >= 0 Then
                         iTemp = PtsArray(i)
                     Else
-                        iTemp = PtsArray(i) * -1
+                        iTemp = PtsArray(i) * -1 - 1
                     End If
 
                     ' Each point is split into two bytes and sent high byte first. For 1000,
@@ -682,9 +682,9 @@ Partial Public Class MainForm1
                     If PtsArray(i) < 0 Then
                         bTemp(Index) = ibyte2 Xor &HFF
                         ' Negative points are stored as the bitwise complement of the magnitude
-                        ' minus one. For -2 the magnitude bytes 00 02 become FF FE, the 16-bit
-                        ' two's-complement pattern of -2.
-                        bTemp(Index + 1) = CInt(CLng(ibyte1 - 1) Xor CLng(&HFF))
+                        ' minus one. For -2 the bytes 00 01 become FF FE, and for -256 the bytes
+                        ' 00 FF become FF 00, the 16-bit two's-complement patterns.
+                        bTemp(Index + 1) = ibyte1 Xor &HFF
                     End If
                     Index = Index + 2
 
