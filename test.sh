@@ -9,11 +9,15 @@ out=tests/bin/Debug/net48
 cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$out/"
 cp "$out/Tests.dll.config" "$out/xunit.console.exe.config"
 home=$(mktemp -d)
+# Under a window manager, as the README's start: Mono maps, unmaps and activates windows as on a desktop. A test
+# is named as it starts and ends; the whole run is bounded, so a hang ends as a failure.
 set +e
-HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
-  mono "$out/xunit.console.exe" "$out/Tests.dll" -parallel none -noappdomain -xml "$home/results.xml" "$@"
+HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'matchbox-window-manager -use_titlebar no &
+  timeout -s QUIT -k 30 2700 mono "$0" "$@"' "$out/xunit.console.exe" "$out/Tests.dll" -parallel none -noappdomain \
+  -verbose -xml "$home/results.xml" "$@"
 rc=$?
 set -e
+[ -s "$home/results.xml" ] || { echo "the tests did not end within 45 minutes"; exit 1; }
 python3 - "$home/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as E
 a = E.parse(sys.argv[1]).getroot().find("assembly")

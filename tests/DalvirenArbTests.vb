@@ -34,7 +34,9 @@ Public Class DalvirenArbTests
                          dlg.rangeMemory.Value = 7
                          dlg.BtnOK.PerformClick()
                      End Sub)
-            Assert.Contains("ARB7,#<block of 8192 bytes>", inst.WaitFor(":TRAC:WAV"))
+            Assert.Equal(":TRAC:WAV ARB7,#<block of 8192 bytes>", inst.WaitFor(":TRAC:WAV"))
+            inst.WaitFor("SYST:ERR?")
+            Run(main, Sub() Assert.True(main.oConn.bDevConnected))
             Using s As New Net.Sockets.TcpClient("127.0.0.1", inst.Port), st = s.GetStream()
                 Dim q = Text.Encoding.ASCII.GetBytes(":TRAC:WAV?" & vbLf)
                 st.Write(q, 0, q.Length)
@@ -55,16 +57,20 @@ Public Class DalvirenArbTests
             Dim main = Connect(inst)
             Post(main, Sub() main.EditWaveformToolStripMenuItem.PerformClick())
             Dim editor As Process = Nothing
-            Dim until = Date.Now.AddSeconds(20)
+            Dim until = Date.Now.AddSeconds(Bound)
             Do Until editor IsNot Nothing OrElse Date.Now > until
                 Threading.Thread.Sleep(200)
-                editor = Process.GetProcesses().FirstOrDefault(Function(p) CommandLine(p.Id).Contains("DALVIREN Arbitrary Waveform.exe"))
+                editor = Process.GetProcesses().FirstOrDefault(Function(p) CommandLine(p.Id).Contains("DALVIREN Arbitrary Waveform.exe" & vbNullChar & "VISA"))
             Loop
-            Assert.EndsWith("DALVIREN Arbitrary Waveform.exe" & vbNullChar & "VISA" & vbNullChar & "ASRL5::INSTR" & vbNullChar, CommandLine(editor.Id))
-            ' The window waits for the editor, so its connection flag is read from here.
-            Assert.False(main.oConn.bDevConnected)
-            Dim idns = inst.Received.Count(Function(c) c = "*IDN?")
-            editor.Kill()
+            Dim idns As Integer
+            Try
+                Assert.EndsWith("DALVIREN Arbitrary Waveform.exe" & vbNullChar & "VISA" & vbNullChar & "ASRL5::INSTR" & vbNullChar, CommandLine(editor.Id))
+                ' The window waits for the editor, so its connection flag is read from here.
+                Assert.False(main.oConn.bDevConnected)
+                idns = inst.Received.Count(Function(c) c = "*IDN?")
+            Finally
+                If editor IsNot Nothing Then editor.Kill()  ' else the window waits on
+            End Try
             WaitUntil(main, Function() main.oConn.bDevConnected)
             Assert.Equal(idns + 1, inst.Received.Count(Function(c) c = "*IDN?"))
         End Using

@@ -163,7 +163,7 @@ Public Class DalvirenConnectionTests
 
     <Fact>
     Public Sub OkOpensMainForm1WhichReadsTheConfigurationAndTheBasicSettings()
-        Using inst As New Instrument(answers:=String.Join(vbLf, ":SYST:CONF?=CONT", "*OPC?=1", "FUNC?=SQU", ":CURRent:LIMit:PEAK:MODE?=0", ":CURRent:LIMit:RMS:MODE?=0",
+        Using inst As New Instrument("DALVIREN,DALVIREN-3300,SN2290,4.11.020", String.Join(vbLf, ":SYST:CONF?=CONT", "*OPC?=1", "FUNC?=SQU", ":CURRent:LIMit:PEAK:MODE?=0", ":CURRent:LIMit:RMS:MODE?=0",
                                                           ":VOLT? MIN=0", ":VOLT? MAX=300", ":VOLT?=120.5", ":VOLT:OFFS? MIN=-424", ":VOLT:OFFS? MAX=424"))
             inst.Route("ASRL3::INSTR")
             Dim conn = OpenDialog("")
@@ -177,9 +177,9 @@ Public Class DalvirenConnectionTests
             Run(main, Sub()
                           Assert.False(main.bTestMode)
                           Assert.Same(conn, main.oConn)
-                          Assert.Equal("DALVIREN-2100", main.DeviceName)
-                          Assert.Equal("1.05", main.FirmwareVer)
-                          Assert.EndsWith("DALVIREN-2100@ASRL3::INSTR Connected", main.Text)
+                          Assert.Equal("DALVIREN-3300", main.ModelName)
+                          Assert.Equal("4.11", main.FirmwareVer)
+                          Assert.EndsWith("DALVIREN-3300@ASRL3::INSTR Connected", main.Text)
                           Assert.Equal("SQU", main.cmbWaveform.Text)
                           Assert.Equal(120.5, main.rangeOutputSetVolt.Value)
                           Assert.Equal(300, main.rangeOutputSetVolt.Range.Maximum)

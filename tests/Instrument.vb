@@ -57,7 +57,7 @@ Public Class Instrument
     End Property
 
     ''' <summary>Waits until a received command starts with the text (case-insensitive) and returns it.</summary>
-    Public Function WaitFor(command As String, Optional seconds As Integer = 20) As String
+    Public Function WaitFor(command As String, Optional seconds As Integer = Bound) As String
         Dim until = Date.Now.AddSeconds(seconds)
         Do
             For Each c In Received

@@ -11,7 +11,9 @@ Public Module Ui
     Public ReadOnly Answers As New Queue(Of DialogResult)
     ''' <summary>Paths a file dialog is answered with, in turn; with none queued it is cancelled. Other common dialogs get OK.</summary>
     Public ReadOnly Files As New Queue(Of String)
-    Private watcher As Timer
+    ''' <summary>Seconds a step, a window or a condition is waited for before the test fails (a busy machine is slow).</summary>
+    Public Const Bound As Integer = 90
+    Private watcher As Thread
     Private host As Control
 
     ''' <summary>
@@ -24,11 +26,11 @@ Public Module Ui
 
     ''' <summary>Creates a window on the UI thread and shows it.</summary>
     Public Function Open(Of T As Form)(create As Func(Of T)) As T
-        Return CType(UiThread().Invoke(Function()
-                                           Dim f = create()
-                                           f.Show()
-                                           Return f
-                                       End Function), T)
+        Return Run(UiThread(), Function()
+                                   Dim f = create()
+                                   f.Show()
+                                   Return f
+                               End Function)
     End Function
 
     Private Function UiThread() As Control
@@ -51,7 +53,7 @@ Public Module Ui
     End Function
 
     ''' <summary>Waits until a visible window of type T is open and returns the newest.</summary>
-    Public Function Find(Of T As Form)(Optional seconds As Integer = 20) As T
+    Public Function Find(Of T As Form)(Optional seconds As Integer = Bound) As T
         Watch()
         Dim until = Date.Now.AddSeconds(seconds)
         Do
@@ -63,15 +65,19 @@ Public Module Ui
         Throw New TimeoutException("no window " & GetType(T).Name)
     End Function
 
-    ''' <summary>Runs a step on the thread that owns the window and waits for it.</summary>
+    ''' <summary>Runs a step on the thread that owns the window and waits for it, Bound seconds at most.</summary>
     Public Sub Run(f As Control, a As Action)
-        Watch()
-        f.Invoke(a)
+        Run(f, Function() As Object
+                   a()
+                   Return Nothing
+               End Function)
     End Sub
 
     Public Function Run(Of T)(f As Control, fn As Func(Of T)) As T
         Watch()
-        Return CType(f.Invoke(fn), T)
+        Dim r = f.BeginInvoke(fn)
+        If Not r.AsyncWaitHandle.WaitOne(Bound * 1000) Then Throw New TimeoutException("a step on " & f.Name & " did not end")
+        Return CType(f.EndInvoke(r), T)
     End Function
 
     ''' <summary>Starts a step that opens a modal window; it goes on while the test waits for that window.</summary>
@@ -81,7 +87,7 @@ Public Module Ui
     End Sub
 
     ''' <summary>Waits until a condition holds, checked on the window's thread.</summary>
-    Public Sub WaitUntil(f As Control, cond As Func(Of Boolean), Optional seconds As Integer = 20)
+    Public Sub WaitUntil(f As Control, cond As Func(Of Boolean), Optional seconds As Integer = Bound)
         Dim until = Date.Now.AddSeconds(seconds)
         Do Until Run(f, cond)
             If Date.Now > until Then Throw New TimeoutException("condition not met")
@@ -131,45 +137,53 @@ Public Module Ui
     Private Sub Watch()
         If watcher IsNot Nothing Then Return
         Dim handled As New HashSet(Of Form)
-        watcher = New Timer(Sub()
-                                handled.RemoveWhere(Function(h) Not h.Visible)  ' a dialog shown again (one SaveFileDialog) is answered again
-                                For Each f As Form In OpenForms()
-                                    If Not f.Visible OrElse handled.Contains(f) Then Continue For
-                                    Dim kind = f.GetType().Name
-                                    If kind = "MessageBoxForm" Then
-                                        handled.Add(f)
-                                        Dim answer = DialogResult.OK
-                                        SyncLock Answers
-                                            If Answers.Count > 0 Then answer = Answers.Dequeue()
-                                        End SyncLock
-                                        SyncLock Messages
-                                            Messages.Add(CStr(Field(f, "msgbox_text")))
-                                        End SyncLock
-                                        f.BeginInvoke(Sub() f.DialogResult = answer)
-                                    ElseIf kind = "DialogForm" Then
-                                        handled.Add(f)
-                                        Dim owner = Field(f, "owner")
-                                        Dim file As String = Nothing
-                                        If TypeOf owner Is FileDialog Then
-                                            SyncLock Files
-                                                If Files.Count > 0 Then file = Files.Dequeue()
-                                            End SyncLock
-                                        End If
-                                        f.BeginInvoke(Sub()
-                                                          If file IsNot Nothing Then
-                                                              ' The filter whose pattern ends with the file's extension is chosen first.
-                                                              Dim pats = CType(owner, FileDialog).Filter.Split("|"c).Where(Function(x, i) i Mod 2 = 1).ToList()
-                                                              Dim k = pats.FindIndex(Function(x) x.EndsWith(IO.Path.GetExtension(file), StringComparison.OrdinalIgnoreCase))
-                                                              If k > 0 Then CType(Field(owner, "fileTypeComboBox"), ComboBox).SelectedIndex = k
-                                                              CType(Field(owner, "fileNameComboBox"), ComboBox).Text = file
-                                                              CType(Field(owner, "openSaveButton"), Button).PerformClick()
-                                                          Else
-                                                              f.DialogResult = If(TypeOf owner Is FileDialog, DialogResult.Cancel, DialogResult.OK)
-                                                          End If
-                                                      End Sub)
-                                    End If
-                                Next
-                            End Sub, Nothing, 200, 200)
+        ' One thread looks every 200 ms, so no two looks overlap on a busy machine.
+        watcher = New Thread(Sub()
+                                 Do
+                                     handled.RemoveWhere(Function(h) Not h.Visible)  ' a dialog shown again (one SaveFileDialog) is answered again
+                                     For Each f As Form In OpenForms()
+                                         If Not f.Visible OrElse handled.Contains(f) Then Continue For
+                                         Dim kind = f.GetType().Name
+                                         Try
+                                             If kind = "MessageBoxForm" Then
+                                                 handled.Add(f)
+                                                 Dim answer = DialogResult.OK
+                                                 SyncLock Answers
+                                                     If Answers.Count > 0 Then answer = Answers.Dequeue()
+                                                 End SyncLock
+                                                 SyncLock Messages
+                                                     Messages.Add(CStr(Field(f, "msgbox_text")))
+                                                 End SyncLock
+                                                 f.BeginInvoke(Sub() f.DialogResult = answer)
+                                             ElseIf kind = "DialogForm" Then
+                                                 handled.Add(f)
+                                                 Dim owner = Field(f, "owner")
+                                                 Dim file As String = Nothing
+                                                 If TypeOf owner Is FileDialog Then
+                                                     SyncLock Files
+                                                         If Files.Count > 0 Then file = Files.Dequeue()
+                                                     End SyncLock
+                                                 End If
+                                                 f.BeginInvoke(Sub()
+                                                                   If file IsNot Nothing Then
+                                                                       ' The filter whose pattern ends with the file's extension is chosen first.
+                                                                       Dim pats = CType(owner, FileDialog).Filter.Split("|"c).Where(Function(x, i) i Mod 2 = 1).ToList()
+                                                                       Dim k = pats.FindIndex(Function(x) x.EndsWith(IO.Path.GetExtension(file), StringComparison.OrdinalIgnoreCase))
+                                                                       If k > 0 Then CType(Field(owner, "fileTypeComboBox"), ComboBox).SelectedIndex = k
+                                                                       CType(Field(owner, "fileNameComboBox"), ComboBox).Text = file
+                                                                       CType(Field(owner, "openSaveButton"), Button).PerformClick()
+                                                                   Else
+                                                                       f.DialogResult = If(TypeOf owner Is FileDialog, DialogResult.Cancel, DialogResult.OK)
+                                                                   End If
+                                                               End Sub)
+                                             End If
+                                         Catch ex As InvalidOperationException     ' the window went away
+                                         End Try
+                                     Next
+                                     Thread.Sleep(200)
+                                 Loop
+                             End Sub) With {.IsBackground = True}
+        watcher.Start()
     End Sub
 
     Private Function Field(o As Object, name As String) As Object

@@ -652,7 +652,7 @@ Partial Public Class MainForm1
                 Me.txtSendBuffer.Text = ":TRAC:WAV ARB" & Me.txtWaveform.Text.Trim & ",#48192"
 
 
-                ReDim bTemp(Me.txtSendBuffer.Text.Length + 8191)
+                ReDim bTemp(Me.txtSendBuffer.Text.Length + 8192)
                 Index = 0
                 ibyte2 = 0
                 ibyte1 = 0
@@ -689,6 +689,7 @@ Partial Public Class MainForm1
                     Index = Index + 2
 
                 Next
+                bTemp(Index) = 10
                 oConn.sendCmd(bTemp)
 
             Else

@@ -809,6 +809,7 @@ Public Class frmVISAConn
             dev488.FormattedIO.WriteLine("*IDN?")
             Dim sIDN As String = dev488.FormattedIO.ReadLine()
             DeviceName = GetDeviceName(sIDN)
+            ModelNameComboBox.Text = DeviceName
             FirmwareVer = GetFirmVer(sIDN)
             fwVersion = FirmwareVer.Split("."c)
             bDevConnected = True
