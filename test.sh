@@ -13,6 +13,7 @@ home=$(mktemp -d)
 # is named as it starts and ends; the whole run is bounded, so a hang ends as a failure.
 set +e
 HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'matchbox-window-manager -use_titlebar no &
+  timeout 60 sh -c "until xprop -root _NET_SUPPORTING_WM_CHECK | grep -q window; do sleep 0.2; done" 2>/dev/null
   timeout -s QUIT -k 30 2700 mono "$0" "$@"' "$out/xunit.console.exe" "$out/Tests.dll" -parallel none -noappdomain \
   -verbose -xml "$home/results.xml" "$@"
 rc=$?
