@@ -47,7 +47,7 @@ Public Module Ui
             th.SetApartmentState(ApartmentState.STA)
             th.IsBackground = True
             th.Start()
-            ready.WaitOne()
+            ready.WaitOne(Bound * 1000)
         End If
         Return host
     End Function
