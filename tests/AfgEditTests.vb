@@ -278,6 +278,13 @@ Public Class AfgEditTests
                End Sub)
     End Sub
 
+    ''' <summary>Whether Mono's X11 driver has the control's window, and every window that holds it, mapped (on screen).</summary>
+    Private Shared Function Mapped(c As Control) As Boolean
+        Dim hwnd = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Dim h = hwnd.GetMethod("ObjectFromHandle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {c.Handle})
+        Return CBool(hwnd.GetProperty("Mapped", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(h))
+    End Function
+
     <Fact>
     Public Sub A07_ZoomMovePalettesAndWindowLayout()
         Dim f = NewWave(Ramp(4096, -20000, 20000))
@@ -302,13 +309,18 @@ Public Class AfgEditTests
                    main.ViewAllToolStripMenuItem.PerformClick()
                    Assert.Equal({0.0, 4096.0, 32767.0}, {f.EditLeft, f.EditWidth, f.EditTop})
 
-                   main.FileToolStripMenuItem.PerformClick()
-                   main.ToolBarToolStripMenuItem.PerformClick()
-                   Assert.False(main.FileToolStrip.Visible)
-                   Assert.False(main.ToolStrip1.Visible)
+                   For Each item In {main.FileToolStripMenuItem, main.EditToolStripMenuItem, main.ToolBarToolStripMenuItem, main.WaveFormToolsToolStripMenuItem}
+                       item.PerformClick()
+                   Next
+                   Assert.False(main.FileToolStrip.Visible Or main.EditToolStrip.Visible Or main.ToolStrip1.Visible Or main.WaveFormToolsToolStrip.Visible)
+               End Sub)
+        ' With every toolbar hidden the panel that holds them has no height and is unmapped.
+        WaitUntil(main, Function() Not Mapped(main.FileToolStrip.Parent))
+        Run(f, Sub()
                    main.FileToolStripMenuItem.PerformClick()
                    main.ToolBarToolStripMenuItem.PerformClick()
                    Assert.True(main.FileToolStrip.Visible And main.ToolStrip1.Visible)
+                   Assert.True(Mapped(main.FileToolStrip) And Mapped(main.ToolStrip1))
 
                    For Each item In {main.CascadeToolStripMenuItem, main.TileVerticalToolStripMenuItem, main.TileHorizontalToolStripMenuItem, main.ArrangeIconsToolStripMenuItem}
                        item.PerformClick()
@@ -344,6 +356,17 @@ Public Class AfgEditTests
                End Sub)
         Closed(d)
         Run(main, Sub() Assert.True(XGridlineAuto And Global.AFGWaveform.My.MySettings.Default.XGridlineAuto))
+        d = Dialog(Of dlgGridlines)(main, Sub() main.GridlinesToolStripMenuItem.PerformClick())
+        Run(d, Sub()
+                   d.chkGridXAuto.Checked = False
+                   d.txtPrimaryX.Text = "700"
+                   d.Cancel_Button.PerformClick()
+               End Sub)
+        Closed(d)
+        Run(main, Sub()
+                      Assert.True(XGridlineAuto And Global.AFGWaveform.My.MySettings.Default.XGridlineAuto)
+                      Assert.Equal(409.6, Global.AFGWaveform.My.MySettings.Default.XGridlineSpacing)
+                  End Sub)
     End Sub
 
     <Fact>
@@ -410,7 +433,7 @@ Public Class AfgEditTests
     Public Sub A11_SaveAsArbAndTxtOpenBackTheSame()
         Dim wave = Enumerable.Range(0, 4096).Select(Function(i) CDbl((i * 37) Mod 65535 - 32767)).ToArray()
         Dim f = NewWave(wave)
-        For Each name In {"back.ARB", "back.TXT"}
+        For Each name In {"back.ARB", "back.TXT", "back-under-a-31-character-names.ARB"}
             Dim file = Path.Combine(Dir, name)
             Dim shown = Messages.Count
             ChooseFile(main, main.SaveAsToolStripMenuItem, file)

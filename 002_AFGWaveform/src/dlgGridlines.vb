@@ -118,7 +118,6 @@ Public Class dlgGridlines
         ' Every preview restores the live grid after drawing, so the grid is already at its Load
         ' values. Closing the window by other means leaves it the same way.
         RestoreGridline()
-        SaveToMySetting()
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub

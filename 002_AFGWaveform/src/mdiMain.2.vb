@@ -332,10 +332,14 @@ Partial Public Class mdiMain
     Private Sub ToolBarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolBarToolStripMenuItem.Click
         ' Visibility simply follows the menu item's checked state.
         ToolStrip1.Visible = ToolBarToolStripMenuItem.Checked
+        ' Mono unmaps TopTSPanel while its height is 0 (all four toolbars hidden) and maps it again only
+        ' when the form's layout next resizes it: without this, a toolbar shown again stays unseen.
+        PerformLayout()
     End Sub
 
     Private Sub ViewToolsToolStripMenuItem_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WaveFormToolsToolStripMenuItem.CheckedChanged
         WaveFormToolsToolStrip.Visible = WaveFormToolsToolStripMenuItem.Checked
+        PerformLayout() ' as in ToolBarToolStripMenuItem_Click
     End Sub
 
     Private Sub StatusBarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusBarToolStripMenuItem.Click

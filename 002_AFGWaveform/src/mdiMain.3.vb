@@ -453,12 +453,12 @@ Partial Public Class mdiMain
                     ' equals bytes only for single-byte text.
                     OutF.Seek(8 - MType.Length, SeekOrigin.Current)
 
-                    BA = UTF8.GetBytes(Path.GetFileNameWithoutExtension(FileName))
+                    BA = UTF8.GetBytes(Mid(Path.GetFileNameWithoutExtension(FileName), 1, 24))
                     CalCSUM(BA, FileChecksum)
-                    OutF.Write(Path.GetFileNameWithoutExtension(FileName).ToCharArray)
-                    ' The name field is 24 bytes. The layout holds only for names of at most 24
-                    ' single-byte characters.
-                    OutF.Seek(24 - Path.GetFileNameWithoutExtension(FileName).Length, SeekOrigin.Current)
+                    OutF.Write(Mid(Path.GetFileNameWithoutExtension(FileName), 1, 24).ToCharArray)
+                    ' The name field is 24 bytes: a longer name is cut to its first 24 characters. The
+                    ' layout holds only for single-byte characters.
+                    OutF.Seek(24 - Mid(Path.GetFileNameWithoutExtension(FileName), 1, 24).Length, SeekOrigin.Current)
 
                     ' Written as a big-endian UInt16, like the three fields that follow.
                     NPoint = 1030

@@ -569,6 +569,7 @@ EndSub:
 #Region "Editbar"
     Private Sub FileToolStripMenuItem_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileToolStripMenuItem.CheckStateChanged
         FileToolStrip.Visible = FileToolStripMenuItem.Checked
+        PerformLayout() ' as in ToolBarToolStripMenuItem_Click
     End Sub
 
     Private Sub FileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileToolStripMenuItem.Click
@@ -577,6 +578,7 @@ EndSub:
 
     Private Sub EditToolStripMenuItem_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.CheckStateChanged
         EditToolStrip.Visible = EditToolStripMenuItem.Checked
+        PerformLayout() ' as in ToolBarToolStripMenuItem_Click
     End Sub
 
     Private Sub EditToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.Click
