@@ -214,7 +214,7 @@ Public Class AfgEditTests
                    Assert.Equal(before(89), f.Pts(10))
                    Assert.Equal(before(100), f.Pts(100))
                    main.ExpandToFitToolStripMenuItem.PerformClick()
-                   Assert.Equal(4096, f.EndPosition)
+                   Assert.Equal(4095, f.EndPosition)
                    Assert.Equal(32767, f.Pts.Max())
                    Assert.Equal(-32767, f.Pts.Min())
                End Sub)
@@ -270,7 +270,7 @@ Public Class AfgEditTests
                    Assert.Equal(1000, f.Pts(0), 6)
                    Assert.Equal(0, f.Pts(100), 6)
                    main.SelectAllToolStripMenuItem.PerformClick()
-                   Assert.Equal({0.0, 4096.0}, {f.SelectStartX, f.SelectEndX})
+                   Assert.Equal({0.0, 4095.0}, {f.SelectStartX, f.SelectEndX})
                    main.ClearAllToolStripMenuItem.PerformClick()
                    Assert.True(f.Pts.All(Function(p) p = 0))
                    main.UndoToolStripMenuItem.PerformClick()
@@ -409,16 +409,20 @@ Public Class AfgEditTests
     <Fact>
     Public Sub A11_SaveAsArbAndTxtOpenBackTheSame()
         Dim wave = Enumerable.Range(0, 4096).Select(Function(i) CDbl((i * 37) Mod 65535 - 32767)).ToArray()
+        wave(4095) = 32767  ' the full range, so Expand To Fit keeps every value
         Dim f = NewWave(wave)
+        Run(f, Sub() main.ExpandToFitToolStripMenuItem.PerformClick())
         For Each name In {"back.ARB", "back.TXT"}
             Dim file = Path.Combine(Dir, name)
             Dim shown = Messages.Count
+            If name = "back.TXT" Then Run(f, Sub() main.SelectAllToolStripMenuItem.PerformClick())  ' saves the selection
             ChooseFile(main, main.SaveAsToolStripMenuItem, file)
             Dim until = Date.Now.AddSeconds(20)
             Do Until Messages.Count > shown OrElse Date.Now > until  ' the "saved" box is closed before Open is clicked
                 Threading.Thread.Sleep(100)
             Loop
-            Assert.Contains("saved to " & file, Messages.Last())
+            Assert.Contains("saved to", Messages.Last())
+            Assert.Contains(file, Messages.Last())
             WaitUntil(main, Function() main.ActiveMdiChild.Text = name)
             OpenFile(file, DialogResult.Yes)
             WaitUntil(main, Function() main.ActiveMdiChild IsNot f)

@@ -21,16 +21,20 @@ Public Class ColorBlending
         Width = Math.Min(Width, Math.Min(Source.Width - SourceX, Dest.Width - DestX))
         Height = Math.Min(Height, Math.Min(Source.Height - SourceY, Dest.Height - DestY))
         If Width <= 0 Or Height <= 0 Then Exit Sub
-        Dim SrcData As BitmapData = Source.LockBits(New Rectangle(SourceX, SourceY, Width, Height), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
-        Dim DstData As BitmapData = Dest.LockBits(New Rectangle(DestX, DestY, Width, Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
+        ' Both bitmaps are locked whole and each row is reached by its offset: Mono's libgdiplus
+        ' writes a locked part that is away from the corner back at (0,0) as well.
+        Dim SrcData As BitmapData = Source.LockBits(New Rectangle(0, 0, Source.Width, Source.Height), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
+        Dim DstData As BitmapData = Dest.LockBits(New Rectangle(0, 0, Dest.Width, Dest.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
         Dim SrcRow(Width - 1), DstRow(Width - 1) As Integer
         For y As Integer = 0 To Height - 1
-            Marshal.Copy(SrcData.Scan0 + y * SrcData.Stride, SrcRow, 0, Width)
-            Marshal.Copy(DstData.Scan0 + y * DstData.Stride, DstRow, 0, Width)
+            Dim SrcAt As IntPtr = SrcData.Scan0 + (SourceY + y) * SrcData.Stride + SourceX * 4
+            Dim DstAt As IntPtr = DstData.Scan0 + (DestY + y) * DstData.Stride + DestX * 4
+            Marshal.Copy(SrcAt, SrcRow, 0, Width)
+            Marshal.Copy(DstAt, DstRow, 0, Width)
             For x As Integer = 0 To Width - 1
                 DstRow(x) = SrcRow(x) And DstRow(x)
             Next
-            Marshal.Copy(DstRow, 0, DstData.Scan0 + y * DstData.Stride, Width)
+            Marshal.Copy(DstRow, 0, DstAt, Width)
         Next
         Source.UnlockBits(SrcData)
         Dest.UnlockBits(DstData)

@@ -513,8 +513,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Scales the wave so its minimum and maximum reach -DefaultVpp and +DefaultVpp about their
-    ''' midpoint. The used points are then stretched over the whole array. At least two used points
-    ''' are needed.
+    ''' midpoint. The used points are then stretched over DefaultPoints points. At least two used
+    ''' points are needed.
     ''' </summary>
     Public Sub ExpandToFit()
         If EndPosition < 1 Then Exit Sub
@@ -542,10 +542,11 @@ Partial Public Class Form1
             If Pts(i) > DefaultVpp Then Pts(i) = DefaultVpp
             If Pts(i) < -DefaultVpp Then Pts(i) = -DefaultVpp
         Next
-        ' Example: with EndPosition 999 the first 1000 points are resampled to Pts.Length, after
-        ' which every slot is in use.
-        Wave2MathSize(Pts, (EndPosition + 1), Pts.Length)
-        EndPosition = UBound(Pts)
+        ' Example: with EndPosition 999 the first 1000 points are resampled to DefaultPoints
+        ' points, 0 to DefaultPoints - 1; Pts keeps its DefaultPoints + 1 slots.
+        Wave2MathSize(Pts, (EndPosition + 1), DefaultPoints)
+        ReDim Preserve Pts(DefaultPoints)
+        EndPosition = DefaultPoints - 1
         InsertPosition = EndPosition
         SaveToUndo()
         RedrawForm()

@@ -290,7 +290,7 @@ Partial Public Class mdiMain
         ActiveForm1.SelectStartX = 0
         ' The selection spans every point and the full range from +DefaultVpp down to -DefaultVpp.
         ActiveForm1.SelectStartY = DefaultVpp
-        ActiveForm1.SelectEndX = DefaultPoints
+        ActiveForm1.SelectEndX = DefaultPoints - 1
         ActiveForm1.SelectEndY = -DefaultVpp
 
         ActiveForm1.RedrawForm(True)

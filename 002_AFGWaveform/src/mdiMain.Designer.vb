@@ -1396,6 +1396,8 @@ Partial Class mdiMain
         Me.SelectedXToolStripTextBox.ForeColor = System.Drawing.SystemColors.WindowText
         Me.SelectedXToolStripTextBox.Name = "SelectedXToolStripTextBox"
         Me.SelectedXToolStripTextBox.Size = New System.Drawing.Size(60, 25)
+        ' Mono lays a ToolStripTextBox out at its text's width; the minimum keeps the designed size.
+        Me.SelectedXToolStripTextBox.TextBox.MinimumSize = Me.SelectedXToolStripTextBox.Size
         '
         'ToolStripSeparator21
         '
@@ -1416,6 +1418,7 @@ Partial Class mdiMain
         Me.SelectedXLengthToolStripTextBox.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SelectedXLengthToolStripTextBox.Name = "SelectedXLengthToolStripTextBox"
         Me.SelectedXLengthToolStripTextBox.Size = New System.Drawing.Size(60, 25)
+        Me.SelectedXLengthToolStripTextBox.TextBox.MinimumSize = Me.SelectedXLengthToolStripTextBox.Size
         '
         'ToolStripSeparator19
         '
@@ -1437,6 +1440,7 @@ Partial Class mdiMain
         Me.SelectedYToolStripTextBox.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SelectedYToolStripTextBox.Name = "SelectedYToolStripTextBox"
         Me.SelectedYToolStripTextBox.Size = New System.Drawing.Size(50, 25)
+        Me.SelectedYToolStripTextBox.TextBox.MinimumSize = Me.SelectedYToolStripTextBox.Size
         '
         'ToolStripSeparator20
         '
@@ -1457,6 +1461,7 @@ Partial Class mdiMain
         Me.SelectedYStopToolStripTextBox.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SelectedYStopToolStripTextBox.Name = "SelectedYStopToolStripTextBox"
         Me.SelectedYStopToolStripTextBox.Size = New System.Drawing.Size(50, 25)
+        Me.SelectedYStopToolStripTextBox.TextBox.MinimumSize = Me.SelectedYStopToolStripTextBox.Size
         '
         'ViewToSelectedToolStripButton
         '
@@ -1505,6 +1510,7 @@ Partial Class mdiMain
         Me.GotoCursorToolStripTextBox.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.GotoCursorToolStripTextBox.Name = "GotoCursorToolStripTextBox"
         Me.GotoCursorToolStripTextBox.Size = New System.Drawing.Size(38, 22)
+        Me.GotoCursorToolStripTextBox.TextBox.MinimumSize = Me.GotoCursorToolStripTextBox.Size
         '
         'ToolStripLabel8
         '
