@@ -9,19 +9,25 @@ out=tests/bin/Debug/net48
 cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$out/"
 cp "$out/Tests.dll.config" "$out/xunit.console.exe.config"
 home=$(mktemp -d)
+results="$home/results.xml"
 # Under a window manager, as the README's start: Mono maps, unmaps and activates windows as on a desktop. A test
 # is named as it starts and ends; the whole run is bounded, so a hang ends as a failure.
 set +e
 HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'matchbox-window-manager -use_titlebar no &
   timeout 60 sh -c "until xprop -root _NET_SUPPORTING_WM_CHECK | grep -q window; do sleep 0.2; done" 2>/dev/null
   timeout -s QUIT -k 30 2700 mono "$0" "$@"' "$out/xunit.console.exe" "$out/Tests.dll" -parallel none -noappdomain \
-  -verbose -xml "$home/results.xml" "$@"
-rc=$?
+  -verbose -xml "$results" "$@" &
+run=$!
+# Mono can crash in libgdiplus while it finalizes at exit, after the results are written, and then hang: once they
+# are written, the runner gets a minute to end. The results decide.
+until [ -s "$results" ] || ! kill -0 $run 2>/dev/null; do sleep 1; done
+timeout 60 tail --pid=$run -f /dev/null || pkill -KILL -f "^mono $out/xunit.console.exe"
+wait $run
 set -e
-[ -s "$home/results.xml" ] || { echo "the tests did not end within 45 minutes"; exit 1; }
-python3 - "$home/results.xml" <<'PY'
+[ -s "$results" ] || { echo "the test runner ended without results"; exit 1; }
+python3 - "$results" <<'PY'
 import sys, xml.etree.ElementTree as E
 a = E.parse(sys.argv[1]).getroot().find("assembly")
 print(f"{a.get('passed')} passed, {a.get('failed')} failed, {a.get('skipped')} skipped")
+sys.exit(1 if int(a.get("failed")) or int(a.get("errors", "0")) or a.get("total") == "0" else 0)
 PY
-exit $rc
