@@ -10,11 +10,14 @@ cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$out/"
 cp "$out/Tests.dll.config" "$out/xunit.console.exe.config"
 home=$(mktemp -d)
 results="$home/results.xml"
-# Under a window manager, as the README's start: Mono maps, unmaps and activates windows as on a desktop. A test
-# is named as it starts and ends; the whole run is bounded, so a hang ends as a failure.
+# Under a window manager, as the README's start: Mono maps, unmaps and activates windows as on a desktop (it is
+# started again if it could not open the display). A test is named as it starts and ends; the whole run is bounded,
+# so a hang ends as a failure.
 set +e
-HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'matchbox-window-manager -use_titlebar no &
-  timeout 60 sh -c "until xprop -root _NET_SUPPORTING_WM_CHECK | grep -q window; do sleep 0.2; done" 2>/dev/null
+HOME="$home" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'for try in 1 2 3; do
+    matchbox-window-manager -use_titlebar no &
+    timeout 30 sh -c "until xprop -root _NET_SUPPORTING_WM_CHECK | grep -q window; do sleep 0.2; done" 2>/dev/null && break
+  done
   timeout -s QUIT -k 30 2700 mono "$0" "$@"' "$out/xunit.console.exe" "$out/Tests.dll" -parallel none -noappdomain \
   -verbose -xml "$results" "$@" &
 run=$!
