@@ -62,7 +62,21 @@ Public Module Ui
             Next
             Thread.Sleep(100)
         Loop While Date.Now < until
-        Throw New TimeoutException("no window " & GetType(T).Name)
+        Throw New TimeoutException("no window " & GetType(T).Name & "; open: " & Shown())
+    End Function
+
+    ''' <summary>The open windows, for a timeout's message: type, text, and a file dialog's folder and file box.</summary>
+    Private Function Shown() As String
+        Return String.Join(", ", OpenForms().Select(Function(f)
+                                                        Dim s = f.GetType().Name & " '" & f.Text & "' " & f.Visible
+                                                        Dim owner = Field(f, "owner")
+                                                        If TypeOf owner Is FileDialog Then
+                                                            Dim view = CType(Field(owner, "mwfFileView"), ListView)
+                                                            s &= " in " & CStr(view.GetType().GetProperty("CurrentFolder", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)?.GetValue(view)) &
+                                                                 " file '" & CType(Field(owner, "fileNameComboBox"), ComboBox).Text & "' selected " & view.SelectedItems.Count
+                                                        End If
+                                                        Return s
+                                                    End Function))
     End Function
 
     ''' <summary>Runs a step on the thread that owns the window and waits for it, Bound seconds at most.</summary>
@@ -90,7 +104,7 @@ Public Module Ui
     Public Sub WaitUntil(f As Control, cond As Func(Of Boolean), Optional seconds As Integer = Bound)
         Dim until = Date.Now.AddSeconds(seconds)
         Do Until Run(f, cond)
-            If Date.Now > until Then Throw New TimeoutException("condition not met")
+            If Date.Now > until Then Throw New TimeoutException("condition not met; open: " & Shown())
             Thread.Sleep(100)
         Loop
     End Sub
