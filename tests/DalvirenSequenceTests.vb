@@ -3,6 +3,8 @@ Imports C1.Win.C1FlexGrid
 Imports DALVIREN
 
 Public Class DalvirenSequenceTests
+    Inherits WindowTest
+
     ''' <summary>Opens the main window from the connection dialog as the program does: select the resource (or Demo), then OK.</summary>
     Private Function Connect(resource As String) As MainForm1
         Dim conn = Open(Function() New frmVISAConn)

@@ -109,7 +109,7 @@ Public Module Ui
         Loop
     End Sub
 
-    ''' <summary>Disposes every window and waits until they are gone.</summary>
+    ''' <summary>Disposes every window, waits until they are gone, and drops what the test left queued or shown.</summary>
     Public Sub CloseAll()
         For Each f In OpenForms()
             If Not f.IsDisposed Then
@@ -123,6 +123,10 @@ Public Module Ui
         Do While OpenForms().Any() AndAlso Date.Now < until
             Thread.Sleep(100)
         Loop
+        ' A path or answer a test queued for a dialog that never came must not answer the next test's dialog.
+        SyncLock Files : Files.Clear() : End SyncLock
+        SyncLock Answers : Answers.Clear() : End SyncLock
+        SyncLock Messages : Messages.Clear() : End SyncLock
     End Sub
 
     ''' <summary>Raises Activated as a window manager does on focusing the window (bare Xvfb has none).</summary>
