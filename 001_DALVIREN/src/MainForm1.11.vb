@@ -23,8 +23,11 @@ Partial Public Class MainForm1
         ' ReadXml infers the tables from the file. Tables(0) row 0 is the header (model, mode,
         ' range), Tables(2) holds one row per step and Tables(3) the matching output parameters.
         ' Tables(3) must have at least as many rows as Tables(2).
-        simXmlDS.ReadXml(simXmlReader)
-        simXmlReader.Close()
+        Try
+            simXmlDS.ReadXml(simXmlReader)
+        Finally
+            simXmlReader.Close()
+        End Try
 
         If Not simXmlDS.Tables(0).Rows(0)(0).ToString().Contains("APS-1102") Then
             Return False
@@ -138,15 +141,17 @@ Partial Public Class MainForm1
     ''' file has passed the format checks.
     ''' </summary>
     Private Function Read_DALVIREN_SimFile(ByVal FileName As String, Optional ByVal Query As Boolean = True) As Boolean
-        Dim stream As New FileStream(FileName, FileMode.Open)
+        Dim stream As FileStream = Nothing
         ' read the parameters from DALVIREN file
-        Dim binaryStream As BinaryReader = New BinaryReader(stream) 'Open file for reading
+        Dim binaryStream As BinaryReader = Nothing 'Open file for reading
         Dim message As String
         ' Leave the checksum accumulator for every byte read except the trailing 4-byte checksum.
         Dim message_style = Globalization.NumberStyles.Any
         Dim TempByte As Integer, TempValue As Integer
 
         If Trim$(FileName) <> "" And My.Computer.FileSystem.FileExists(FileName) Then
+            stream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+            binaryStream = New BinaryReader(stream)
             Try
                 Dim PortCount As UInt16
                 Dim MaskValue As UInt16

@@ -204,7 +204,7 @@ Public Class frmVISAConn
         Dim fs As System.IO.FileStream
         ' The file is opened outside the Try, so a missing or locked file throws to the caller
         ' instead of being reported here.
-        fs = New System.IO.FileStream(sFilename, IO.FileMode.Open)
+        fs = New System.IO.FileStream(sFilename, IO.FileMode.Open, IO.FileAccess.Read)
         br = New System.IO.BinaryReader(fs)
         Dim writeBufferMax As Integer = 8192
         Try
