@@ -33,10 +33,10 @@ Partial Public Class MainForm1
         ' A blank name or a missing file returns False before the grids are touched.
         If Not Trim(FileName) = "" And My.Computer.FileSystem.FileExists(FileName) Then
 
-            m_stream = New FileStream(FileName, FileMode.Open)
-            m_reader = New BinaryReader(m_stream)
-
             Try
+                m_stream = New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                m_reader = New BinaryReader(m_stream)
+
                 'Reset CheckSum
                 Call CalCSUM_Reset(FileChecksum)
 
@@ -468,6 +468,7 @@ Partial Public Class MainForm1
                 ' Any failure shows the exception and returns False. Rows added before the failure
                 ' stay in the grids.
                 MsgBox(ex.ToString)
+                TimerQuery.Enabled = True
                 Read_DALVIREN_SeqFile = False
                 Exit Function
             Finally
