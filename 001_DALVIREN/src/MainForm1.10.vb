@@ -15,11 +15,12 @@ Partial Public Class MainForm1
     ''' the Try shows a message box and returns False.
     ''' </summary>
     Private Function Save_DALVIREN_SetFile(ByVal FileName As String) As Boolean
-        ' FileMode.Create replaces any existing file. An error opening the file happens before the
-        ' Try and reaches the caller.
-        Dim fs As System.IO.FileStream = New System.IO.FileStream(FileName, System.IO.FileMode.Create)
+        ' The data is written to a temporary file, opened inside the Try, and copied over
+        ' FileName only when every field has been written. A failure shows the message box and
+        ' leaves any existing file as it was.
+        Dim TempName As String = Nothing
+        Dim fs As System.IO.FileStream = Nothing
         Dim bw As BinaryWriter
-        bw = New BinaryWriter(fs)
         Dim style As System.Globalization.NumberStyles = System.Globalization.NumberStyles.Any
         Dim i As UInt32
         Dim j As Integer    'General FOR LOOP
@@ -27,6 +28,9 @@ Partial Public Class MainForm1
 
         oMisc.frmMisc_Query()
         Try
+            TempName = System.IO.Path.GetTempFileName()
+            fs = New System.IO.FileStream(TempName, System.IO.FileMode.Create)
+            bw = New BinaryWriter(fs)
             Dim fptr As Long
 
             '--------------------------DALVIREN NAME & LENGTH---------------------------------
@@ -551,6 +555,7 @@ Partial Public Class MainForm1
 
             bw.Close()
             fs.Close()
+            System.IO.File.Copy(TempName, FileName, True)
             Return True
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -561,6 +566,7 @@ Partial Public Class MainForm1
             If fs IsNot Nothing Then
                 fs.Close()
             End If
+            If TempName IsNot Nothing Then System.IO.File.Delete(TempName)
         End Try
     End Function
 #End Region

@@ -7,11 +7,12 @@ Partial Public Class MainForm1
     Private Function Save_DALVIREN_SeqFile(ByVal FileName As String) As Boolean
 
 
-        ' FileMode.Create truncates an existing file, and this open is outside the Try. A failure
-        ' to open reaches the caller instead of the message box. A save that fails later leaves a
-        ' partial file.
-        Dim FileStream As New System.IO.FileStream(FileName, System.IO.FileMode.Create)
-        Dim FileWriter As New System.IO.BinaryWriter(FileStream)
+        ' The data is written to a temporary file, opened inside the Try, and copied over
+        ' FileName only when every field has been written. A failure shows the message box and
+        ' leaves any existing file as it was.
+        Dim TempName As String = Nothing
+        Dim FileStream As System.IO.FileStream = Nothing
+        Dim FileWriter As System.IO.BinaryWriter = Nothing
 
         Dim ModeNum As UInt16
         Dim RangeNum As UInt16
@@ -21,6 +22,10 @@ Partial Public Class MainForm1
         Dim allowText As System.Globalization.NumberStyles = System.Globalization.NumberStyles.Any
 
         Try
+
+            TempName = System.IO.Path.GetTempFileName()
+            FileStream = New System.IO.FileStream(TempName, System.IO.FileMode.Create)
+            FileWriter = New System.IO.BinaryWriter(FileStream)
 
             Dim jj As Integer
 
@@ -431,6 +436,7 @@ Partial Public Class MainForm1
 
             FileWriter.Close()
             FileStream.Close()
+            System.IO.File.Copy(TempName, FileName, True)
             Return True
 
         Catch ex As Exception
@@ -442,6 +448,7 @@ Partial Public Class MainForm1
 
             ' On failure the writer is not closed; closing the stream is what releases the file.
             If FileStream IsNot Nothing Then FileStream.Close()
+            If TempName IsNot Nothing Then System.IO.File.Delete(TempName)
 
         End Try
 

@@ -14,18 +14,22 @@ Partial Public Class MainForm1
         Dim VBArray_Byte() As Byte
         Dim JudgeVoltRange As UShort
 
+        Dim TempName As String = Nothing
         Dim fileStream As IO.FileStream = Nothing
         Dim fileWriter As IO.BinaryWriter
 
-        ' FileMode.Create empties an existing file at once. This line is outside the Try, so an
-        ' open failure goes to the caller, while a failure inside the Try leaves a partial file.
-        fileStream = New IO.FileStream(FileName, IO.FileMode.Create)
-        fileWriter = New IO.BinaryWriter(fileStream)
+        ' The data is written to a temporary file, opened inside the Try, and copied over
+        ' FileName only when every field has been written. A failure shows the message box and
+        ' leaves any existing file as it was.
 
         Dim Num_Style As NumberStyles
         Num_Style = NumberStyles.Any
 
         Try
+            TempName = IO.Path.GetTempFileName()
+            fileStream = New IO.FileStream(TempName, IO.FileMode.Create)
+            fileWriter = New IO.BinaryWriter(fileStream)
+
             'STEP_NUM (6)
             'SPAR_RECORD SingleParaRecord[MAX_STEP_NUM];
             'CPAR_RECORD ComplexParaRecord[MAX_STEP_NUM];
@@ -351,6 +355,7 @@ Partial Public Class MainForm1
 
             fileWriter.Close()
             fileStream.Close()
+            IO.File.Copy(TempName, FileName, True)
 
             Return True
 
@@ -361,6 +366,7 @@ Partial Public Class MainForm1
             If Not fileStream Is Nothing Then
                 fileStream.Close()
             End If
+            If TempName IsNot Nothing Then IO.File.Delete(TempName)
         End Try
     End Function
 
