@@ -251,10 +251,10 @@ Partial Public Class MainForm1
                 If oConn.bDevConnected Then
 
 
-                    ' This block runs when cmbModeSeq has text or equals cmbMode. Once the Case
-                    ' Else below clears cmbModeSeq, later visits with a non-empty cmbMode skip the
-                    ' block, so neither the message nor :SYST:CONF SEQ is sent again.
-                    If Not "" = cmbModeSeq.Text Or cmbModeSeq.Text = cmbMode.Text Then
+                    ' This block runs when cmbModeSeq has text, equals cmbMode, or cmbMode is a
+                    ' sequence mode. Once the Case Else below clears cmbModeSeq, later visits with
+                    ' any other non-empty cmbMode skip the block, so the message is not sent again.
+                    If Not "" = cmbModeSeq.Text Or cmbModeSeq.Text = cmbMode.Text Or cmbMode.Text = "AC-INT" Or cmbMode.Text = "ACDC-INT" Or cmbMode.Text = "DC-INT" Then
 
                         Select Case cmbMode.Text
                             ' Only these output modes allow sequences. The device is switched to
@@ -469,7 +469,7 @@ Partial Public Class MainForm1
     End Sub
 
     Private Sub TabControl1_TabStopChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.TabStopChanged
-        Select Case TabControl1.TabIndex
+        Select Case TabControl1.SelectedIndex
             Case 0
                 btnSet.Visible = True
                 btnReload.Visible = True
