@@ -241,8 +241,8 @@ Partial Public Class MainForm1
 
             If Not IsNothing(flexSPAR.Item(intStep, "aps_wave")) Then
                 Dim sWave As String = flexSPAR.Item(intStep, "aps_wave").ToString
-                sWave = sWave.Replace("[Vpp]", "")
-                sWave = sWave.Replace("[Vrms]", "")
+                sWave = sWave.Replace(" [Vpp]", "")
+                sWave = sWave.Replace(" [Vrms]", "")
                 strSPAR = strSPAR.Replace("?WFORM?", sWave)
             Else
                 MsgBox("The " & intStep.ToString & "th " & flexSPAR.Cols("aps_wave").Caption & " value is empth!", MsgBoxStyle.Critical)
@@ -256,7 +256,7 @@ Partial Public Class MainForm1
 
             If Not IsNothing(flexCPAR.Item(intStep, "stp_on_phase")) Then
                 If cmbModeSeq.Text = "DC-INT" Then
-                    strSPAR = strSPAR.Replace("?STARTPH?", CInt(0))
+                    strSPAR = strSPAR.Replace("?stp_on_phase?", CInt(0))
                 Else
                     strSPAR = strSPAR.Replace("?stp_on_phase?", (CDbl(flexCPAR.Item(intStep, "stp_on_phase"))).ToString(CultureInfo.InvariantCulture))
                 End If
