@@ -31,6 +31,12 @@ Partial Public Class MainForm1
         If rdoOutRange600.Checked = True And Not bInitSetting Then
             If MsgBoxResult.Yes = MsgBox("This Operation resets setting on the window. Continue?", MsgBoxStyle.YesNo) Then
                 txtSendBuffer.Text = cmdSetVolRange & "R600"
+                oConn.sendCmd(txtSendBuffer.Text)
+                lblOutputRange.Tag = "600"
+                Me.Cursor = Cursors.WaitCursor
+                System.Threading.Thread.Sleep(3000)
+                Reload()
+                Me.Cursor = Cursors.Arrow
             End If
         End If
     End Sub
@@ -56,6 +62,7 @@ Partial Public Class MainForm1
                     Select Case lblOutputRange.Tag
                         Case "100" : rdoOutRange100.Checked = True
                         Case "200" : rdoOutRange200.Checked = True
+                        Case "600" : rdoOutRange600.Checked = True
                         Case "AUTO" : rdoOutRangeAuto.Checked = True
                     End Select
                 End If
@@ -145,9 +152,9 @@ Partial Public Class MainForm1
     End Sub
 
     Private Sub flexCPAR_BeforeEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles flexCPAR.BeforeEdit
-        ' Columns 6 through 11 of the first step row cannot be edited; every other cell, including
+        ' Columns 5 through 11 of the first step row cannot be edited; every other cell, including
         ' those in later steps, stays editable.
-        If e.Col > 5 And e.Col < 12 And e.Row = 1 Then
+        If e.Col > 4 And e.Col < 12 And e.Row = 1 Then
             e.Cancel = True
         Else
             e.Cancel = False
