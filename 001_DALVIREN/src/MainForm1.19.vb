@@ -69,7 +69,7 @@ Partial Public Class MainForm1
                 ' _loop for rows. 
                 For iCol = 1 To flexSPAR.Cols.Count - 1
                     ' _loop for columns. 
-                    sInsBuffer = sInsBuffer & IIf(IsDBNull(flexSPAR.Item(iRow, iCol)), Convert.ToChar(9), flexSPAR.Item(iRow, iCol)) & Convert.ToChar(9)
+                    sInsBuffer = sInsBuffer & IIf(IsDBNull(flexSPAR.Item(iRow, iCol)), "", flexSPAR.Item(iRow, iCol)) & Convert.ToChar(9)
                     ' _tab the cell. 
                 Next iCol
                 ' Every cell, the last included, is followed by a tab, and every row ends with CR
@@ -161,8 +161,8 @@ Partial Public Class MainForm1
                                 flexSPAR.Item(lSRow, "stp_Step_time") = StmStepTime
                             ElseIf StmStepTime < 0.0001 Then
                                 flexSPAR.Item(lSRow, "stp_Step_time") = Val(0.0001).ToString
-                            ElseIf StmStepTime > 9999.9999 Then
-                                flexSPAR.Item(lSRow, "stp_Step_time") = Val(0.0001).ToString
+                            ElseIf StmStepTime > 999.9999 Then
+                                flexSPAR.Item(lSRow, "stp_Step_time") = Val(999.9999).ToString
                             End If
                         Catch ex As Exception
                             Exit For
@@ -523,7 +523,7 @@ NextStep:
             Case Keys.Delete
                 Call SeqDelete()
             Case Keys.Insert
-                Call SeqInsert()
+                If Not (e.Control Or e.Shift) Then Call SeqInsert()
             Case Keys.Tab
                 ' Tab moves focus between the two grids.
                 Me.flexCPAR.Select()
