@@ -18,7 +18,11 @@ Partial Public Class MainForm1
                 lVal = -1
                 sVal = flexCPAR.Editor.Text
                 If IsNumeric(sVal) Then
-                    lVal = CInt(sVal)
+                    Try
+                        lVal = CInt(sVal)
+                    Catch ex As OverflowException
+                        lVal = -1
+                    End Try
                     If lVal < 0 Or lVal > 999 Then e.Cancel = True
                 Else
                     e.Cancel = True
@@ -89,7 +93,10 @@ Partial Public Class MainForm1
             ' strictly inside exit unchanged, and exactly 0 or 359.9 match neither clamp.
             Case "stp_on_phase", "stp_off_phase"
                 Dim dVal As Double
-                dVal = Double.Parse(flexCPAR.Editor.Text.ToString)
+                If Not Double.TryParse(flexCPAR.Editor.Text.ToString, dVal) Then
+                    e.Cancel = True
+                    Exit Select
+                End If
                 Try
                     If dVal > 0 And dVal < 359.9 Then Exit Select
                 Catch ex As Exception
@@ -125,6 +132,7 @@ Partial Public Class MainForm1
 
         oForm.oParent = Me
         oForm.ShowDialog()
+        oForm.Dispose()
 
         TimerQuery.Enabled = bTmrQtyEn
     End Sub

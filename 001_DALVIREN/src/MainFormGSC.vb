@@ -708,6 +708,7 @@ Public Class MainFormGSC
         Dim f As New AboutBoxAPS
         f.oParent = Me
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     ''' <summary>
