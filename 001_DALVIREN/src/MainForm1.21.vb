@@ -280,15 +280,18 @@ Partial Public Class MainForm1
         End If
     End Sub
     Private Sub AlertAndChangeSlew(ByVal sAction As String)
-        ' Nothing happens unless remote sensing is on and the user answers Yes. Only a "SLOP"
-        ' request with the slope radio checked sends a command, and switching to slope mode also
-        ' turns remote sensing off.
+        ' Nothing happens unless remote sensing is on and the user answers Yes. A "SLOP"
+        ' request with the slope radio checked or a "0" request sends a command, and switching to
+        ' slope mode also turns remote sensing off.
         If chkRmtSensing.Checked Then
             If vbYes = MsgBox("DALVIREN Remote Sensing state is ON! Go or Quit? ", MsgBoxStyle.YesNo) Then
                 If RadioSelwSlop.Checked And lblSlew.Tag <> "SLOP" And sAction = "SLOP" Then
                     sVar = oConn.sendCmd(":SYSTem:SLEW:MODE SLOP")
                     lblSlew.Tag = "SLOP"
                     If chkRmtSensing.Checked Then chkRmtSensing.Checked = False
+                ElseIf sAction = "0" And lblSlew.Tag <> "0" Then
+                    sVar = oConn.sendCmd(":SYSTem:SLEW:MODE 0")
+                    lblSlew.Tag = "0"
                 End If
             End If
         End If
@@ -399,14 +402,13 @@ Partial Public Class MainForm1
             ElseIf oControl.Controls.Count > 0 Then
                 'loop through all the controls in the container
                 Dim oFound As Control = FindControl(oControl.Controls, strControlName)
-                ' This name check is needed because a search that finds nothing returns the last
-                ' control it visited rather than Nothing, and returns Nothing only for an empty
-                ' collection.
+                ' A search that finds nothing returns Nothing, so only a matching control is
+                ' returned from here.
                 If oFound IsNot Nothing AndAlso oFound.Name = strControlName Then Return oFound
             End If
         Next
         'control was not found
-        Return oControl
+        Return Nothing
     End Function
 
     ''' <summary>
