@@ -62,7 +62,7 @@ Partial Public Class MainForm1
         Norm2_Code_sim.Enabled = bControl
 
         chkRepeat.Enabled = bControl
-        Repeat_sim.Enabled = bControl
+        Repeat_sim.Enabled = bControl AndAlso chkRepeat.Checked
 
         Switch1.Enabled = bControl
         swOutput.Enabled = bControl
