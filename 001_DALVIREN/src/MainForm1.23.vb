@@ -60,7 +60,6 @@ Partial Public Class MainForm1
             flexSPAR.Rows.Add()
             ' InvariantCulture makes a device reply like "0.5" parse the same on every Windows
             ' locale, including locales that use a comma decimal separator.
-            flexSPAR(flexSPAR.Rows.Count - 1, "stp_Step_time") = Double.Parse(SPAR(0), System.Globalization.CultureInfo.InvariantCulture)
             flexSPAR(flexSPAR.Rows.Count - 1, "aps_acv") = Double.Parse(SPAR(0), System.Globalization.CultureInfo.InvariantCulture)
             flexSPAR(flexSPAR.Rows.Count - 1, "aps_acvbehavior") = SPAR(1)
             flexSPAR(flexSPAR.Rows.Count - 1, "aps_dcv") = Double.Parse(SPAR(2), System.Globalization.CultureInfo.InvariantCulture)
@@ -85,6 +84,7 @@ Partial Public Class MainForm1
             sRet = oConn.getCmd(":SEQ:CPAR?")
             CPAR = Split(sRet, ",")
             flexCPAR.Rows.Add()
+            flexSPAR(flexSPAR.Rows.Count - 1, "stp_Step_time") = Double.Parse(CPAR(0), System.Globalization.CultureInfo.InvariantCulture)
             flexCPAR(flexCPAR.Rows.Count - 1, "stp_on_phase") = Double.Parse(CPAR(1), System.Globalization.CultureInfo.InvariantCulture)
             ' The reply field is converted implicitly to an index, so "0" shows OFF and "1" shows
             ' ON. Any other value throws.
