@@ -327,11 +327,11 @@ Partial Public Class MainForm1
                         Try
 
                             ' The limits depend on the range and on whether the model name
-                            ' contains "-351". LimitDCV is the most negative allowed output and
+                            ' contains "DALVIREN-2". LimitDCV is the most negative allowed output and
                             ' RateACV the most positive, and both voltage checks below use this
                             ' pair.
                             If cmbRangeSeq.Text = "(LO) 100" Then
-                                If InStr(frmVISAConn.ModelNameComboBox.Text, "-351") > 0 Then
+                                If InStr(frmVISAConn.ModelNameComboBox.Text, "DALVIREN-2") > 0 Then
                                     LimitDCV = -250
                                     RateACV = 250
                                     RateDCV = 175
@@ -341,7 +341,7 @@ Partial Public Class MainForm1
                                     RateDCV = 200
                                 End If
                             Else
-                                If InStr(frmVISAConn.ModelNameComboBox.Text, "-351") > 0 Then
+                                If InStr(frmVISAConn.ModelNameComboBox.Text, "DALVIREN-2") > 0 Then
                                     LimitDCV = -500
                                     RateACV = 500
                                     RateDCV = 350

@@ -60,7 +60,11 @@ Partial Public Class MainForm1
 
                 Case "aps_freq"
                     ' Values below 100 Hz are allowed down to the mode's minimum
-                    Dim txt As Double = Double.Parse(.Editor.Text.ToString)
+                    Dim txt As Double
+                    If Not Double.TryParse(.Editor.Text.ToString, txt) Then
+                        e.Cancel = True
+                        Exit Sub
+                    End If
                     Try
                         ' Only values strictly between the minimum and 999.9 leave here. A value
                         ' equal to a bound falls through to the clamp below, which leaves it as
@@ -198,23 +202,27 @@ Partial Public Class MainForm1
                     .Editor.Text = comboarray(1)
 
                 Case "aps_acv", "aps_dcv"
-                    Dim GridText As Double = Double.Parse(.Editor.Text.ToString)
+                    Dim GridText As Double
+                    If Not Double.TryParse(.Editor.Text.ToString, GridText) Then
+                        e.Cancel = True
+                        Exit Sub
+                    End If
                     If cmbRangeSeq.Text = "(LO) 100" Then
-                        If InStr(ModelName, "-351", CompareMethod.Binary) > 0 Then            ' Model no. 351
+                        If InStr(ModelName, "DALVIREN-2", CompareMethod.Binary) > 0 Then
                             isep_min = -250
                             isep_max = 250
                             isep_max_rec = 175
-                        Else
+                        Else                                                        ' Model no. 351
                             isep_min = -285
                             isep_max = 285
                             isep_max_rec = 200
                         End If
                     Else       ' (HI) 500V
-                        If InStr(ModelName, "-351", CompareMethod.Binary) > 0 Then            ' Model no. 351
+                        If InStr(ModelName, "DALVIREN-2", CompareMethod.Binary) > 0 Then
                             isep_min = -500
                             isep_max = 500
                             isep_max_rec = 350
-                        Else
+                        Else                                                        ' Model no. 351
                             isep_min = -570
                             isep_max = 570
                             isep_max_rec = 400
@@ -304,13 +312,13 @@ Partial Public Class MainForm1
                             Dim aps_acv_eq As Double
                             Dim isep_max1 As Double
                             Dim isep_min1 As Double
-                            aps_acv_val = .Item(e.Row, "aps_acv")
-                            Dim comboList_aps_wave As String = .Cols("aps_wave").ComboList
-                            Dim comboarray_aps_wave() As String = Split(comboList_aps_wave, "|")
-                            Dim index As Integer = Array.IndexOf(comboarray_aps_wave, (.Item(e.Row, "aps_wave")).ToString)
-                            Dim frmlt As Double = fCFWaveform(index)
-                            Dim contains_substring As Boolean = (.Item(e.Row, "aps_wave")).ToString.Contains("[Vpp]")
                             Try
+                                aps_acv_val = .Item(e.Row, "aps_acv")
+                                Dim comboList_aps_wave As String = .Cols("aps_wave").ComboList
+                                Dim comboarray_aps_wave() As String = Split(comboList_aps_wave, "|")
+                                Dim index As Integer = Array.IndexOf(comboarray_aps_wave, (.Item(e.Row, "aps_wave")).ToString)
+                                Dim frmlt As Double = fCFWaveform(index)
+                                Dim contains_substring As Boolean = (.Item(e.Row, "aps_wave")).ToString.Contains("[Vpp]")
                                 If contains_substring Then
                                     aps_acv_eq = GridText * 0.5
                                 Else
