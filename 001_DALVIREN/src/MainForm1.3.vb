@@ -286,6 +286,7 @@ Partial Public Class MainForm1
         ' ShowDialog blocks until the dialog closes, so the timer stays disabled for the whole
         ' time the dialog is open.
         f.ShowDialog()
+        f.Dispose()
 
         TimerQuery.Enabled = bTimer
     End Sub
