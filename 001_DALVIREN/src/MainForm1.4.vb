@@ -403,11 +403,11 @@ Partial Public Class MainForm1
                 oConn.sendCmd(txtSendBuffer.Text)
                 '
                 If Not UnitTestSetAPS(cmdSetVolRange.Trim & "?", sVar) Then
-                    rangeVoltVpkLow.Focus()
-                    rangeVoltVpkLow.BackColor = Color.Red
+                    lblOutputRange.Focus()
+                    lblOutputRange.BackColor = Color.Red
                     Exit Sub
                 Else
-                    rangeVoltVpkLow.BackColor = Color.White
+                    lblOutputRange.BackColor = Color.White
                     'aftersuccess..send into the device or chart
                     If bTestMode Then MsgBox("OutputRange CMD :=" & cmdSetVolRange & sVar)
                     lblOutputRange.Tag = txtSend
@@ -435,8 +435,8 @@ Partial Public Class MainForm1
         End If
 
         If (oConn.Enabled And rangeGain.Tag <> rangeGain.Value.ToString And rangeGain.Enabled) Then
-            ' The gain is formatted as "###0.0000" for the send, the expected readback and the
-            ' stored Tag, e.g. 1.5 gives "1.5000".
+            ' The gain is formatted as "###0.0000" for the send and the expected readback, e.g.
+            ' 1.5 gives "1.5000". Tag keeps the raw Value.ToString.
             If bTestMode Then MsgBox("rangeGain CMD :=:INPut:GAIN " & Format(rangeGain.Value, "###0.0000"))
             '
             oConn.sendCmd(":INPut:GAIN ", Format(rangeGain.Value, "###0.0000"))
@@ -448,7 +448,7 @@ Partial Public Class MainForm1
             Else
                 rangeGain.BackColor = Color.White
                 'aftersuccess..send into the device or chart         '::28
-                rangeGain.Tag = Format(rangeGain.Value, "###0.0000")
+                rangeGain.Tag = rangeGain.Value.ToString
             End If
         End If
 
