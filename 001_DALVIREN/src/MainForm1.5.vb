@@ -190,8 +190,8 @@ Partial Public Class MainForm1
 
             Me.lblOutputRange.Tag = sTmp
 
-            Me.TimerQuery.Enabled = bTimer
         End If
+        Me.TimerQuery.Enabled = bTimer
 
     End Sub
 
@@ -251,8 +251,8 @@ Partial Public Class MainForm1
                 SwitchInit.Value = True
             End If
 
-            Me.TimerQuery.Enabled = bTimer
         End If
+        Me.TimerQuery.Enabled = bTimer
 
     End Sub
 
