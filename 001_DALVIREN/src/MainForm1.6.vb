@@ -4,7 +4,7 @@ Partial Public Class MainForm1
     ''' <summary>
     ''' Puts the instrument in continuous mode, reads back every setting, and loads each control's
     ''' allowed range, precision and current value. bInitSetting stays True while the controls are
-    ''' filled, and it is cleared only at the normal end of the method.
+    ''' filled, and it is cleared at the normal end of the method or when the instrument is not ready.
     ''' </summary>
     Private Sub DoQryInit()
         Dim dCurrInUp As Double, dLimPeakCur As Double, dLimRmsCur As Double
@@ -19,8 +19,8 @@ Partial Public Class MainForm1
         iMin = 0
         iMax = 0
         Me.Cursor = Cursors.WaitCursor
-        ' Polling is paused for the whole read-back and is turned back on only at the end, so no
-        ' timer query runs between these queries.
+        ' Polling is paused for the whole read-back and is turned back on at the end, or when the
+        ' instrument is not ready, so no timer query runs between these queries.
         TimerQuery.Enabled = False
         If oConn.bDevConnected Then
             Call DoQryModeRange()
@@ -32,6 +32,8 @@ Partial Public Class MainForm1
             If sTmp <> "1" Then
                 MsgBox("Device is not ready to execute CONTINUE Function!", MsgBoxStyle.Critical)
                 Me.Cursor = Cursors.Default
+                TimerQuery.Enabled = True
+                bInitSetting = False
                 Exit Sub
             End If
         Else
@@ -141,6 +143,7 @@ Partial Public Class MainForm1
 
         'Voltage DCV
         'Voltage DCV--record voltage setting
+        Dim rangeTpPrev As NationalInstruments.UI.Range = rangeTp
         If rangeOutputSetVoltDCV.Enabled = True And oConn.Enabled Then
             iMin = oConn.getCmdv(cmdQryDcVolImm & " MIN")
             iMax = oConn.getCmdv(cmdQryDcVolImm & " MAX")
@@ -171,7 +174,7 @@ Partial Public Class MainForm1
             End If
         End If
 
-        rangeOutputSetVoltDCV.Range = rangeTp
+        If rangeTp IsNot Nothing AndAlso rangeTp IsNot rangeTpPrev Then rangeOutputSetVoltDCV.Range = rangeTp
         iVolDigi = GetPrecision(sTmp)
         rangeOutputSetVoltDCV.FormatMode = NationalInstruments.UI.NumericFormatMode.CreateSimpleDoubleMode(iVolDigi)
         rangeOutputSetVoltDCV.CoercionInterval = 1 / (10 ^ iVolDigi)
@@ -312,7 +315,7 @@ Partial Public Class MainForm1
                 rangeVoltRms.Value = Val(oConn.getCmd(cmdQryVolLimVpp))
             End If
 
-            rangeVoltRms.Tag = rangeVoltVpkHigh.Value.ToString
+            rangeVoltRms.Tag = rangeVoltRms.Value.ToString
 
             If iMin = iMax Then
                 rangeVoltRms.Enabled = False
@@ -518,9 +521,9 @@ Partial Public Class MainForm1
             rangeGain.Value = dGain
             rangeGain.Tag = rangeGain.Value.ToString
 
-            ' Here the lock depends on the current gain equalling MAX, not on MIN equalling MAX.
+            ' Here the lock depends on MIN equalling MAX.
             ' The gain control and its label are disabled together.
-            If dGain = iMax Then
+            If iMin = iMax Then
                 Label42.Enabled = False
                 rangeGain.Enabled = False
             End If
@@ -595,8 +598,8 @@ Partial Public Class MainForm1
         swOutput.Tag = swOutput.Value.ToString
 
         TimerQuery.Enabled = True
-        ' The initialising flag is cleared only after every control has been loaded and polling
-        ' has restarted.
+        ' On the normal path, the initialising flag is cleared after every control has been loaded
+        ' and polling has restarted.
         bInitSetting = False
         Me.Cursor = Cursors.Arrow
     End Sub
