@@ -315,7 +315,10 @@ Public Class DalvirenBasicTests
                           Assert.Equal({True, True, True, False, True, False, True, False}, lit({main.LabelOV, main.LabelOCRMS, main.LabelOH, main.LabelShort, main.LabelOCPK, main.LabelFAN, main.LabelCal, main.LabelOP}))
                           Assert.Equal({True, True}, lit({main.LabelLine, main.LabelIStartup}))
                           Assert.Equal({True, True, False, True, False, True}, lit({main.LabelFreq, main.LabelSenErr, main.LabelWatt, main.LabelIrms2, main.LabelIpk2, main.LabelSenWar}))
+                          main.oConn.sendCmd("STAT:QUES:COND 0")
+                          Click(main.swOutput)
                       End Sub)
+            WaitUntil(main, Function() main.LabelOV.BackColor = Color.Gray)
         End Using
     End Sub
 
@@ -346,6 +349,8 @@ Public Class DalvirenBasicTests
                          End Sub
             choose(main.ExportToolStripMenuItem1, 3, True)
             inst.WaitFor("*SAV 3")
+            choose(main.ExportToolStripMenuItem1, 3, True)
+            WaitUntil(main, Function() inst.Received.Count(Function(c) c = "*SAV 3") = 2)
             Run(main, Sub() main.rangeOutputSetVolt.Value = 10)
             choose(main.ImportToolStripMenuItem1, 5, False)
             choose(main.ImportToolStripMenuItem1, 3, True)

@@ -149,7 +149,7 @@ Partial Public Class MainForm1
 
         sErrMsg = oConn.getCmd("STAT:QUES:COND?")
         lblCmdResult.Text = "STAT:QUES:COND?:" & sErrMsg
-        If sErrMsg = "0" Then
+        If Not IsNumeric(sErrMsg) Then
             If iCount > 10000 Then
                 iCount = 0
             End If
@@ -222,7 +222,7 @@ Partial Public Class MainForm1
 
         sErrMsg = oConn.getCmd("STAT:LOCK:COND?")
         lblCmdResult.Text = cmdQryMemStatus & ":" & sErrMsg
-        If sErrMsg = "0" Then
+        If Not IsNumeric(sErrMsg) Then
             If iCount > 10000 Then
                 iCount = 0
             End If
@@ -248,8 +248,8 @@ Partial Public Class MainForm1
         'WARN register
         sErrMsg = oConn.getCmd("STAT:WARN:COND?")
         lblCmdResult.Text = cmdQryMemStatus & ":" & sErrMsg
-        ' In this register a reply of "1" takes the no-decode path, as "0" does for the other two.
-        If sErrMsg = "1" Then
+        ' In each register only a non-numeric reply takes the no-decode path.
+        If Not IsNumeric(sErrMsg) Then
             If iCount > 10000 Then
                 iCount = 0
             End If
@@ -497,6 +497,7 @@ Partial Public Class MainForm1
 
             Else
                 ' On No, the range recorded in lblOutputRange.Tag is re-checked.
+                bInitSetting = True
                 Select Case lblOutputRange.Tag
                     Case "100"
                         rdoOutRange100.Checked = True
@@ -505,6 +506,7 @@ Partial Public Class MainForm1
                     Case "AUTO"
                         rdoOutRangeAuto.Checked = True
                 End Select
+                bInitSetting = False
                 Exit Sub
             End If
         End If
@@ -554,9 +556,8 @@ Partial Public Class MainForm1
             oMemory.MemNo = CInt(txtMemoryNo.Text)
         End If
         oMemory.ShowDialog()
-        ' Only acts when the dialog returns iDo = 1 and a slot number different from the one
-        ' already in the box.
-        If (Not oMemory.MemNo.ToString = txtMemoryNo.Text) And (oMemory.iDo = 1) Then
+        ' Only acts when the dialog returns iDo = 1.
+        If oMemory.iDo = 1 Then
             txtMemoryNo.Text = oMemory.MemNo.ToString
 
             If txtSendBuffer.Text <> String.Empty Then
@@ -572,6 +573,7 @@ Partial Public Class MainForm1
 
         End If
         oMemory.Close()
+        oMemory.Dispose()
     End Sub
 
     Private Sub ExportToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToolStripMenuItem1.Click
@@ -598,7 +600,7 @@ Partial Public Class MainForm1
         End If
         oMemory.ShowDialog()
 
-        ' Same rule as saving: nothing is recalled when the chosen slot equals the number already
+        ' Nothing is recalled when the chosen slot equals the number already
         ' shown.
         If (Not oMemory.MemNo.ToString = txtMemoryNo.Text) And (oMemory.iDo = 1) Then
             txtMemoryNo.Text = oMemory.MemNo.ToString
@@ -616,6 +618,7 @@ Partial Public Class MainForm1
             End If
         End If
         oMemory.Close()
+        oMemory.Dispose()
     End Sub
     Private Sub ImportToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportToolStripMenuItem1.Click
         'Import
