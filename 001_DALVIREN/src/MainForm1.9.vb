@@ -14,18 +14,18 @@ Partial Public Class MainForm1
     ''' </summary>
     Private Function Read_DALVIREN_SetFile(ByVal FileName As String) As Boolean
 
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim br As BinaryReader
         Dim strings As String
 
-        fs = New System.IO.FileStream(FileName, FileMode.Open)
-        br = New BinaryReader(fs)
 
         Dim style As NumberStyles = NumberStyles.Any
         ' Parsing runs only for a non-blank name of an existing file, and otherwise the result is
         ' False.
         If Not (Trim(FileName) = "") And My.Computer.FileSystem.FileExists(FileName) Then
             Try
+                fs = New System.IO.FileStream(FileName, FileMode.Open, FileAccess.Read)
+                br = New BinaryReader(fs)
                 Dim Is_Version As Integer
                 Dim Is_ModelNo As Short
                 Dim Is_MfgrNo As Short
@@ -91,6 +91,7 @@ Partial Public Class MainForm1
                 Dim Is_IRMS_Limit As Boolean
 
                 Dim BT_TEMP As Byte()
+                Dim is_MiscSel(6) As Byte
 
                 Dim RangeStr As String
                 Dim ComboStr As String
@@ -241,52 +242,28 @@ Partial Public Class MainForm1
                 is_OP_VsetPoint_Ctrl = BT_TEMP(0)
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
-                ' These controls are written during parsing, before the checksum check. A file
-                ' rejected later has already changed them. Setting SelectedIndex past the item
-                ' count throws, which ends the read through the Catch.
-                oMisc.ComboBox1.SelectedIndex = BT_TEMP(0)
+                ' These selections are held here and copied to the controls only after the
+                ' checks below pass.
+                is_MiscSel(0) = BT_TEMP(0)
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
-                oMisc.ComboBox2.SelectedIndex = BT_TEMP(0)
+                is_MiscSel(1) = BT_TEMP(0)
 
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
-                ' Any nonzero byte counts as on.
-                If BT_TEMP(0) = 0 Then
-                    chkRmtSensing.Checked = False
-                Else
-                    chkRmtSensing.Checked = True
-                End If
+                is_MiscSel(2) = BT_TEMP(0)
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
-                If BT_TEMP(0) = 0 Then
-                    RadioSelwTime.Checked = True
-                    RadioSelwSlop.Checked = False
-                Else
-                    RadioSelwTime.Checked = False
-                    RadioSelwSlop.Checked = True
-                End If
+                is_MiscSel(3) = BT_TEMP(0)
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
-                If BT_TEMP(0) = 0 Then
-                    oMisc.ComboBox3.SelectedIndex = 0
-                Else
-                    oMisc.ComboBox3.SelectedIndex = 1
-                End If
+                is_MiscSel(4) = BT_TEMP(0)
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
-                If BT_TEMP(0) = 0 Then
-                    oMisc.ComboBox4.SelectedIndex = 0
-                Else
-                    oMisc.ComboBox4.SelectedIndex = 1
-                End If
+                is_MiscSel(5) = BT_TEMP(0)
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
-                If BT_TEMP(0) = 0 Then
-                    oMisc.ComboBox5.SelectedIndex = 0
-                Else
-                    oMisc.ComboBox5.SelectedIndex = 1
-                End If
+                is_MiscSel(6) = BT_TEMP(0)
 
                 BT_TEMP = br.ReadBytes(1)
                 CalCSUM(BT_TEMP, FileChecksum)
@@ -497,6 +474,38 @@ Partial Public Class MainForm1
                     br.Close()
                     fs.Close()
                     Return False
+                End If
+                ' Setting SelectedIndex past the item count throws, which ends the read through
+                ' the Catch.
+                oMisc.ComboBox1.SelectedIndex = is_MiscSel(0)
+                oMisc.ComboBox2.SelectedIndex = is_MiscSel(1)
+                ' Any nonzero byte counts as on.
+                If is_MiscSel(2) = 0 Then
+                    chkRmtSensing.Checked = False
+                Else
+                    chkRmtSensing.Checked = True
+                End If
+                If is_MiscSel(3) = 0 Then
+                    RadioSelwTime.Checked = True
+                    RadioSelwSlop.Checked = False
+                Else
+                    RadioSelwTime.Checked = False
+                    RadioSelwSlop.Checked = True
+                End If
+                If is_MiscSel(4) = 0 Then
+                    oMisc.ComboBox3.SelectedIndex = 0
+                Else
+                    oMisc.ComboBox3.SelectedIndex = 1
+                End If
+                If is_MiscSel(5) = 0 Then
+                    oMisc.ComboBox4.SelectedIndex = 0
+                Else
+                    oMisc.ComboBox4.SelectedIndex = 1
+                End If
+                If is_MiscSel(6) = 0 Then
+                    oMisc.ComboBox5.SelectedIndex = 0
+                Else
+                    oMisc.ComboBox5.SelectedIndex = 1
                 End If
                 ' SwitchInit has to be set before the range Select, which reads it to choose
                 ' between default and limit voltages.
