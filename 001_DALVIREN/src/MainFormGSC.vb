@@ -338,7 +338,7 @@ Public Class MainFormGSC
                 Exit Sub
             Else
                 cmbMode.BackColor = Color.White
-                lblOutMode.Tag = cmbMode.Text
+                lblMode.Tag = cmbMode.Text
             End If
         End If
 
@@ -640,7 +640,7 @@ Public Class MainFormGSC
                         RadioButton3.Enabled = True
                         RadioButton3.Checked = True
                         CheckLine.Enabled = False
-                    Case "IP3W"
+                    Case "1P3W"
                         Application.DoEvents()
                         RadioButton3.Enabled = True
                         RadioButton4.Enabled = False
