@@ -10,7 +10,7 @@ Public Class MyUpDown
 
     ' NOTE: not all flex grid applications use "InitializeEditor". 
     Public Sub C1EditorInitialize(ByVal value As Object, ByVal editorAttributes As System.Collections.IDictionary)
-        value = Convert.ChangeType(value, GetType(Decimal)) ' use the right type
+        Me.Value = CDec(Convert.ChangeType(value, GetType(Decimal))) ' use the right type
         Me.Select(0, Int32.MaxValue) ' select all text
     End Sub
 
