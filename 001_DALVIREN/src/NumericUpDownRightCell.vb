@@ -14,7 +14,7 @@ Public Class NumericUpDownRightCell
         ' control's value untouched.
         If Value IsNot Nothing AndAlso Not DBNull.Value.Equals(Value) Then
             If Decimal.TryParse(Value.ToString, tmp) Then
-                ctl.Value = tmp
+                ctl.Value = Math.Max(ctl.Minimum, Math.Min(ctl.Maximum, tmp))
             End If
         Else
             ctl.Value = 1
