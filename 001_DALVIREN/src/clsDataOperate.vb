@@ -138,7 +138,7 @@ Public Class clsDataOperate
                 oItem = DirectCast(oColPrars.Item(i), clsNameNo)
 
                 If oItem.Note = "OUTPUT" Then
-                    oItem.No = CStr(spCmd.Parameters(oItem.Name).Value)
+                    oItem.No = Convert.ToString(spCmd.Parameters(oItem.Name).Value)
                 End If
 
             Next
@@ -159,9 +159,9 @@ Public Class clsDataOperate
         Dim Begin_date As Date
         Dim End_Date As Date
         Dim scalarReturn As Double
-        ' The whole statement is uppercased, including quoted literals, so the keyword
-        ' replacements below match whatever case the caller used.
-        Dim strSql1 As String = strSql.ToUpper
+        ' The statement keeps its case. The keyword replacements below compare as text,
+        ' so they match whatever case the caller used.
+        Dim strSql1 As String = strSql
 
         Begin_date = Now
         sErrMsg = ""
@@ -178,22 +178,22 @@ Public Class clsDataOperate
 
             Select Case iDBKind
                 Case 3      'access
-                    If InStr(strSql1, "SYSDATE") Then
-                        strSql1 = Replace(strSql1, "SYSDATE", "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "'")
+                    If InStr(1, strSql1, "SYSDATE", CompareMethod.Text) Then
+                        strSql1 = Replace(strSql1, "SYSDATE", "'" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "'", 1, -1, CompareMethod.Text)
                     End If
-                    If InStr(strSql1, "TO_DATE") Then
+                    If InStr(1, strSql1, "TO_DATE", CompareMethod.Text) Then
                         ' Only the two masks below are removed. For example,
                         ' TO_DATE(D,'YYYY/MM/DD') becomes D.
-                        strSql1 = Replace(strSql1, "TO_DATE(", "")
-                        strSql1 = Replace(strSql1, ",'YYYY/MM/DD')", "")
-                        strSql1 = Replace(strSql1, ",'YYYY/MM/DD HH24:MI:SS')", "")
+                        strSql1 = Replace(strSql1, "TO_DATE(", "", 1, -1, CompareMethod.Text)
+                        strSql1 = Replace(strSql1, ",'YYYY/MM/DD')", "", 1, -1, CompareMethod.Text)
+                        strSql1 = Replace(strSql1, ",'YYYY/MM/DD HH24:MI:SS')", "", 1, -1, CompareMethod.Text)
                     End If
 
                 Case 1      'ORACLE
                     ' These lines turn Access-style SQL into Oracle SQL: " AS " aliases lose the
                     ' keyword, VAL( becomes TO_NUMBER(, and bracketed names lose their brackets.
-                    strSql1 = Replace(strSql1, " AS ", " ")
-                    strSql1 = Replace(strSql1, "VAL(", "TO_NUMBER(")
+                    strSql1 = Replace(strSql1, " AS ", " ", 1, -1, CompareMethod.Text)
+                    strSql1 = Replace(strSql1, "VAL(", "TO_NUMBER(", 1, -1, CompareMethod.Text)
                     strSql1 = Replace(strSql1, "[", "")
                     strSql1 = Replace(strSql1, "]", "")
 
@@ -204,11 +204,13 @@ Public Class clsDataOperate
             ' Tracing runs before the statement executes. At this point scalarReturn is still 0,
             ' End_Date marks the end of the rewriting step, and sErrMsg has just been cleared.
             If bTrace And bKeep Then
+                Dim oTraceCon As OleDbConnection = oledbcon
                 oledbcmd = New OleDbCommand
                 oledbcmd.CommandTimeout = 10                     '超时时间秒
                 oledbcmd.CommandType = System.Data.CommandType.Text
                 oledbcmd.Connection = oledbcon
                 TraceSQL(strSql1, scalarReturn.ToString, Begin_date, End_Date)
+                oledbcon = oTraceCon
             End If
 
 
@@ -227,6 +229,9 @@ Public Class clsDataOperate
             End If
         Catch ex As Exception
             sErrMsg = ex.Message
+            If iDBConnMethod = 2 Then
+                oledbcon.Close()
+            End If
         End Try
 
 
@@ -274,7 +279,7 @@ Public Class clsDataOperate
 
             oledbda = New OleDbDataAdapter(strSql1, oledbcon)
             oledbda.Fill(myds)
-            oledbda = Nothing
+            Dim oledbcb As New OleDbCommandBuilder(oledbda)
 
 
             End_date = Now
@@ -301,7 +306,9 @@ Public Class clsDataOperate
                 oledbcon = getcon()
             End If
 
-            oledbcon.Open()
+            If oledbcon.State = ConnectionState.Closed Then
+                oledbcon.Open()
+            End If
 
             myOleDbCommand.Connection = oledbcon
 
