@@ -31,6 +31,7 @@ Namespace C1.Win.C1FlexGrid
 
     Public Enum FileFormatEnum
         TextTab
+        TextCustom
     End Enum
 
     <Flags()> Public Enum FileFlags
@@ -565,7 +566,8 @@ Namespace C1.Win.C1FlexGrid
             If spare > 0 Then last.Width += spare
         End Sub
 
-        ' Tab-separated text, one line per row; IncludeFixedCells adds the caption row and fixed columns.
+        ' Tab-separated text (TextCustom: separated by the first of ClipSeparators), one line per row;
+        ' IncludeFixedCells adds the caption row and fixed columns.
         Public Sub SaveGrid(ByVal fileName As String, ByVal format As FileFormatEnum, ByVal flags As FileFlags)
             Dim fixedToo As Boolean = (flags And FileFlags.IncludeFixedCells) <> 0
             Dim c0 As Integer = If(fixedToo, 0, _cols.Fixed)
@@ -575,7 +577,7 @@ Namespace C1.Win.C1FlexGrid
                 For c As Integer = c0 To ColumnCount - 1
                     cells(c - c0) = Convert.ToString(Me(r, c))
                 Next
-                sb.Append(String.Join(vbTab, cells)).Append(vbCrLf)
+                sb.Append(String.Join(If(format = FileFormatEnum.TextCustom, ClipSeparators(0), vbTab), cells)).Append(vbCrLf)
             Next
             File.WriteAllText(fileName, sb.ToString())
         End Sub

@@ -413,8 +413,8 @@ Public Class DalvirenSequenceTests
             Dim csv = IO.Directory.GetFiles(IO.Path.Combine(DataDir, "log"), "*.csv").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).Last()
             Dim lines = IO.File.ReadAllLines(csv)
             Assert.Equal(rows, lines.Length)
-            Assert.StartsWith("Time[s]" & vbTab & "Vavg" & vbTab & "Vrms", lines(0).TrimStart(ControlChars.Tab))
-            Assert.Contains(vbTab & "230.5" & vbTab, lines(1))
+            Assert.StartsWith("Time[s],Vavg,Vrms", lines(0).TrimStart(","c))
+            Assert.Contains(",230.5,", lines(1))
             SyncLock Answers : Answers.Enqueue(DialogResult.Yes) : End SyncLock
             Run(log, Sub()
                          Ctl(Of Button)(log, "btnDataReload").PerformClick()

@@ -187,7 +187,7 @@ Public Class frmDatalogAPS
             ' Rows.Count includes the header row, so the file is written only when at least two
             ' rows have been logged.
             If flexLog1.Rows.Count > 2 Then
-                flexLog1.SaveGrid("" & sFileName, FileFormatEnum.TextTab, FileFlags.IncludeFixedCells)
+                flexLog1.SaveGrid("" & sFileName, FileFormatEnum.TextCustom, FileFlags.IncludeFixedCells)
             End If
 
             MsgBox("Log Data has been saved into [" & sFileName & "]", MsgBoxStyle.Information)
@@ -424,14 +424,16 @@ Public Class frmDatalogAPS
     End Sub
 
     ''' <summary>
-    ''' Unlike the Stop button, this leaves btnDataReload and PanelOutputRange as they are.
+    ''' Like the Stop button, this also enables btnDataReload and PanelOutputRange again.
     ''' </summary>
     Private Sub DataLogStop()
         btnDataLogRun.Enabled = True
         btnDataLogStop.Enabled = False
         Timer1.Enabled = False
-        iTotIdx = iDataIdx
+        iDataIdx = iTotIdx
         btnSaveDataLog.Enabled = True
+        btnDataReload.Enabled = True
+        PanelOutputRange.Enabled = True
 
         Return
     End Sub
