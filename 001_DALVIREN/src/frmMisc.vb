@@ -151,22 +151,22 @@ Public Class frmMisc
         ' an index maps to the wrong command or runs past the end, since the AC-INT lists have 8
         ' entries and the other AC lists have 7.
         If oParent.cmbMode.Text = "DC-INT" Then
-            oParent.oConn.sendCmd(":DISP:MEAS:SOUR1 " & Me.MeasItems1_DC_CMD(Me.Meas1ComboBox.SelectedIndex))
-            oParent.oConn.sendCmd(":DISP:MEAS:SOUR2 " & Me.MeasItems2_DC_CMD(Me.Meas2ComboBox.SelectedIndex))
-            oParent.oConn.sendCmd(":DISP:MEAS:SOUR3 " & Me.MeasItems3_DC_CMD(Me.Meas3ComboBox.SelectedIndex))
+            If Me.Meas1ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR1 " & Me.MeasItems1_DC_CMD(Me.Meas1ComboBox.SelectedIndex))
+            If Me.Meas2ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR2 " & Me.MeasItems2_DC_CMD(Me.Meas2ComboBox.SelectedIndex))
+            If Me.Meas3ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR3 " & Me.MeasItems3_DC_CMD(Me.Meas3ComboBox.SelectedIndex))
         Else
             'EVAL AC MODE...
             If oParent.cmbMode.Text = "AC-INT" Then
-                oParent.oConn.sendCmd(":DISP:MEAS:SOUR1 " & Me.MeasItems1_AC_THD_CMD(Me.Meas1ComboBox.SelectedIndex))
-                oParent.oConn.sendCmd(":DISP:MEAS:SOUR2 " & Me.MeasItems2_AC_THD_CMD(Me.Meas2ComboBox.SelectedIndex))
+                If Me.Meas1ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR1 " & Me.MeasItems1_AC_THD_CMD(Me.Meas1ComboBox.SelectedIndex))
+                If Me.Meas2ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR2 " & Me.MeasItems2_AC_THD_CMD(Me.Meas2ComboBox.SelectedIndex))
             Else
-                oParent.oConn.sendCmd(":DISP:MEAS:SOUR1 " & Me.MeasItems1_AC_CMD(Me.Meas1ComboBox.SelectedIndex))
-                oParent.oConn.sendCmd(":DISP:MEAS:SOUR2 " & Me.MeasItems2_AC_CMD(Me.Meas2ComboBox.SelectedIndex))
+                If Me.Meas1ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR1 " & Me.MeasItems1_AC_CMD(Me.Meas1ComboBox.SelectedIndex))
+                If Me.Meas2ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR2 " & Me.MeasItems2_AC_CMD(Me.Meas2ComboBox.SelectedIndex))
             End If
             If oParent.cmbMode.Text.Contains("Sync") Then
-                oParent.oConn.sendCmd(":DISP:MEAS:SOUR3 " & Me.MeasItems3_AC_SYNC_CMD(Me.Meas3ComboBox.SelectedIndex))
+                If Me.Meas3ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR3 " & Me.MeasItems3_AC_SYNC_CMD(Me.Meas3ComboBox.SelectedIndex))
             Else
-                oParent.oConn.sendCmd(":DISP:MEAS:SOUR3 " & Me.MeasItems3_AC_CMD(Me.Meas3ComboBox.SelectedIndex))
+                If Me.Meas3ComboBox.SelectedIndex >= 0 Then oParent.oConn.sendCmd(":DISP:MEAS:SOUR3 " & Me.MeasItems3_AC_CMD(Me.Meas3ComboBox.SelectedIndex))
             End If
         End If
     End Sub
