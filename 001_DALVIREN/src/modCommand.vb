@@ -245,6 +245,7 @@ Module modCommand
         ' The schema is inferred from the file, and only the first table is used. The lookups
         ' below need that table to have Command_id and Command_code columns.
         Dset.ReadXml(Xreader)
+        Xreader.Close()
 
         '设置视图
         Dview = New DataView(Dset.Tables(0))
@@ -254,9 +255,9 @@ Module modCommand
         Dview.Sort = "Command_id"
         Row = Dview.Find("Command_id")
         If Row = -1 Then
-            MsgBox("Item Not Found")
+            System.Diagnostics.Debug.WriteLine("Item Not Found")
         Else
-            MsgBox(Dview(Row)("Command_code").ToString() + "  " + Dview(Row)("Product_Price").ToString())
+            System.Diagnostics.Debug.WriteLine(Dview(Row)("Command_code").ToString())
         End If
 
 
