@@ -417,7 +417,7 @@ Public Class AfgEditTests
                       Assert.True(f0.IsDisposed)
                       Assert.Equal(wave, f.Pts.Take(4096).ToArray())
                       Assert.Equal(4095, f.EndPosition)
-                      Assert.Equal("IEC THD: 0.09 [%];CSA THD: 0.08 [%]", f.MeasLabel.Text)
+                      Assert.Equal("IEC THD: 30.00 [%];CSA THD: 28.73 [%]", f.MeasLabel.Text)
                       f.InsertPosition = 0
                   End Sub)
 

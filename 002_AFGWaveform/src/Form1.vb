@@ -37,6 +37,7 @@ Partial Public Class Form1
     Dim XCenter, YCenter As Double
     Private preBmp As Bitmap
     Private oriBmp As Bitmap
+    Private toolCursor As System.Windows.Forms.Cursor
 
     Public Sub New()
 
@@ -244,9 +245,9 @@ Partial Public Class Form1
             DCMag = DCMag + Re_FFT(I) * Re_FFT(I)
             DCMag = DCMag + Im_FFT(I) * Im_FFT(I)
         Next
-        ' The IEC figure is harmonic power over fundamental power. The CSA figure is harmonic
-        ' power over total power, so it never exceeds the IEC figure.
-        MeasLabel.Text = "IEC THD: " & FormatNumber(DCMag / FundMag, 2, , , ) & " [%];" & "CSA THD: " & FormatNumber(DCMag / (FundMag + DCMag), 2, , , ) & " [%]"
+        ' The IEC figure is the square root of harmonic power over fundamental power, in percent.
+        ' The CSA figure uses total power instead, so it never exceeds the IEC figure.
+        MeasLabel.Text = "IEC THD: " & FormatNumber(Math.Sqrt(DCMag / FundMag) * 100, 2, , , ) & " [%];" & "CSA THD: " & FormatNumber(Math.Sqrt(DCMag / (FundMag + DCMag)) * 100, 2, , , ) & " [%]"
     End Sub
 
     ''' <summary>
@@ -535,6 +536,7 @@ Partial Public Class Form1
 
             End If
         Next
+        If MaxV = MinV Then Exit Sub
         MultipleRate = (DefaultVpp * 2) / (MaxV - MinV)
         Mid = (MaxV + MinV) / 2
         For i = 0 To UBound(Pts)
@@ -648,7 +650,7 @@ Partial Public Class Form1
         If EditLeft > X Then
             EditLeft = X - EditWidth / 2
         End If
-        If (EditLeft + Me.Width) < X Then
+        If (EditLeft + EditWidth) < X Then
             EditLeft = X - EditWidth / 2
         End If
         If EditTop < Y Then
@@ -806,15 +808,20 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Form1_MouseEnter(sender As Object, e As System.EventArgs) Handles Me.MouseEnter
+        Dim oldCursor As System.Windows.Forms.Cursor = toolCursor
         If mdiMain.HandToolStripMenuItem.Checked = True Then
             Dim FS As New System.IO.MemoryStream(My.Resources.Resource1.hmove)
-            Me.Cursor = New System.Windows.Forms.Cursor(FS)
+            toolCursor = New System.Windows.Forms.Cursor(FS)
+            Me.Cursor = toolCursor
         ElseIf mdiMain.PenToolStripMenuItem.Checked = True Or mdiMain.LineToolStripMenuItem.Checked = True Then
             Dim FS As New System.IO.MemoryStream(My.Resources.Resource1.pencil)
-            Me.Cursor = New System.Windows.Forms.Cursor(FS)
+            toolCursor = New System.Windows.Forms.Cursor(FS)
+            Me.Cursor = toolCursor
         Else
+            toolCursor = Nothing
             Me.Cursor = Cursors.Default
         End If
+        If Not oldCursor Is Nothing Then oldCursor.Dispose()
     End Sub
 
     Private Sub Form1_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
@@ -826,6 +833,7 @@ Partial Public Class Form1
                 MYv = MP.PixToCY(e.Y)
                 ' The current canvas is cloned, so the rubber-band line is drawn over a clean copy
                 ' on each move.
+                If Not preBmp Is Nothing Then preBmp.Dispose()
                 preBmp = MP.Mybmp.Clone
                 If mdiMain.LineToolStripMenuItem.Checked Then
                     g.DrawImage(preBmp, 0, 0)
@@ -1059,6 +1067,10 @@ Partial Public Class Form1
             Call BlendOperation.BlendImages(bmpEdit, 0, 0, bmpEdit.Width, bmpEdit.Height, MP.Mybmp, SelStartPix_X, MP.CYtoPix(EditTop), ColorBlending.BlendOperation.ROP_SourceAND)
             DestGraphic.DrawImage(MP.Mybmp, 0, 0)
             DestGraphic.DrawImage(bmpEdit, SelStartPix_X, MP.CYtoPix(EditTop))
+            EditoG.Dispose()
+            BackG.Dispose()
+            bmpEdit.Dispose()
+            bmp.Dispose()
         End If
 
     End Sub
@@ -1150,10 +1162,12 @@ Partial Public Class Form1
         EditXDiv = EditWidth / 10
         EditYDiv = EditHeight / 8
 
-        ' Automatic sub-grid spacing is 1/100 of the span rounded to 0.1. Example: width 4096
-        ' gives 40.96, stored as 41.
+        ' Automatic sub-grid spacing is 1/100 of the span rounded to 0.1, or unrounded when that
+        ' gives 0. Example: width 4096 gives 40.96, stored as 41.
         If XGridlineAuto Then XSubGridlineSpacing = CInt(Math.Abs(EditWidth / 100) * 10) / 10
         If YGridlineAuto Then YSubGridlineSpacing = CInt(Math.Abs(EditHeight / 80) * 10) / 10
+        If XGridlineAuto And XSubGridlineSpacing = 0 Then XSubGridlineSpacing = Math.Abs(EditWidth / 100)
+        If YGridlineAuto And YSubGridlineSpacing = 0 Then YSubGridlineSpacing = Math.Abs(EditHeight / 80)
         JMax = Math.Abs(EditWidth / XSubGridlineSpacing)
         Dim NYJmax As Double = Math.Abs(EditHeight / YSubGridlineSpacing)
         Dim Yv As Double
@@ -1232,10 +1246,11 @@ Partial Public Class Form1
 
         ' The area around the edit box is painted over, so wave and grid lines drawn past its
         ' edges are hidden before the labels go on.
+        MyBrush.Dispose()
         MyBrush = New SolidBrush(Me.BackColor)
         MP.MyGraphic.FillRectangle(MyBrush, MP.CXtoPix(EditLeft), 0, Me.ClientSize.Width, MP.CYtoPix(EditTop) - 2)
         MP.MyGraphic.FillRectangle(MyBrush, MP.CXtoPix(EditLeft), MP.CYtoPix(EditTop - EditHeight) + 2, Me.ClientSize.Width, Me.ClientSize.Height - MP.CYtoPix(EditTop - EditHeight))
-        MP.MyGraphic.FillRectangle(MyBrush, MP.CXtoPix(EditLeft + EditWidth) + 2, MP.CYtoPix(EditTop), Me.ClientSize.Width - MP.CXtoPix(EditWidth + EditLeft), MP.CWtoPix(EditHeight))
+        MP.MyGraphic.FillRectangle(MyBrush, MP.CXtoPix(EditLeft + EditWidth) + 2, MP.CYtoPix(EditTop), Me.ClientSize.Width - MP.CXtoPix(EditWidth + EditLeft), MP.CHtoPix(EditHeight))
         pen1.Color = Color.Black
         pen1.Width = 1
 
@@ -1296,6 +1311,9 @@ Partial Public Class Form1
             preBmp = Nothing
         End If
         preBmp = MP.Mybmp.Clone
+        MyFont.Dispose()
+        MyBrush.Dispose()
+        pen1.Dispose()
 
     End Sub
 
@@ -1368,6 +1386,7 @@ Partial Public Class Form1
         mdiMain.CursorVerticalValueToolStripLabel.Text = FormatNumber(Pts(InsertPosition), 0, , , TriState.True)
         mdiMain.CursorVolt.Text = FormatNumber(Pts(InsertPosition) / 32767 * CDbl(mdiMain.ExpAmpVpp.Text) / 2, 1, , , TriState.True)
 
+        If Not g Is Nothing Then g.Dispose()
         g = Me.CreateGraphics
 
         ProgressForm.Close()
@@ -1445,6 +1464,7 @@ Partial Public Class Form1
 
         mdiMain.CursorVerticalValueToolStripLabel.Text = FormatNumber(Pts(InsertPosition), 0, , , TriState.True)
         mdiMain.CursorVolt.Text = FormatNumber(Pts(InsertPosition) / 32767 * CDbl(mdiMain.ExpAmpVpp.Text) / 2, 1, , , TriState.True)
+        If Not preBmp Is Nothing Then preBmp.Dispose()
         preBmp = MP.Mybmp.Clone
         g.DrawImage(MP.Mybmp, 0, 0)
         If UndoItems > 0 Then mdiMain.UndoToolStripButton.Enabled = True Else mdiMain.UndoToolStripButton.Enabled = False
