@@ -29,10 +29,10 @@ Partial Public Class mdiMain
         ' NumberStyles.Any also accepts group separators, currency symbols and exponents, in line
         ' with IsNumeric.
         X = CInt(Double.Parse(GotoCursorToolStripTextBox.Text, Globalization.NumberStyles.Any))
-        ' The index is clamped to 0..DefaultPoints, not to UBound(Pts). The TextChanged handler
+        ' The index is clamped to 0..UBound(Pts). The TextChanged handler
         ' below instead ignores indexes outside 0..UBound(Pts).
-        If X > DefaultPoints Then
-            X = DefaultPoints
+        If X > UBound(ActiveForm1.Pts) Then
+            X = UBound(ActiveForm1.Pts)
         End If
         If X < 0 Then
             X = 0
@@ -45,11 +45,11 @@ Partial Public Class mdiMain
         CursorVerticalValueToolStripLabel.Text = FormatNumber(Y, 0, TriState.UseDefault, TriState.UseDefault, TriState.True)
         Dim vX As Double
         vX = ActiveForm1.Pts(X)
-        ' Raw sample divided by full scale 32767, then by the amplitude text, then by 2. For a
-        ' sample of 32767 and ExpAmpVpp "1": 32767 / 32767 / 1 / 2 = 0.5. A zero amplitude gives
-        ' an infinite or NaN Double rather than an exception. Non-numeric amplitude text throws
+        ' Raw sample divided by full scale 32767, then multiplied by the amplitude text, then divided by 2. For a
+        ' sample of 32767 and ExpAmpVpp "1": 32767 / 32767 * 1 / 2 = 0.5. A zero amplitude gives
+        ' 0 rather than an exception. Non-numeric amplitude text throws
         ' from Double.Parse.
-        vX = vX / 32767 / Double.Parse(ExpAmpVpp.Text.ToString) / 2
+        vX = vX / 32767 * Double.Parse(ExpAmpVpp.Text.ToString) / 2
         CursorVolt.Text = FormatNumber(vX, 1, TriState.UseDefault, TriState.UseDefault, TriState.True)
         ' The undo snapshot is taken before GotoCursor, so it holds the state from before the
         ' jump.
