@@ -28,6 +28,7 @@ Public Class NI4882GPIB
     Public BoardNo As Integer = 0
     Private ErrMessage As ErrorMessage
     Private WriteCompleted As Boolean = False
+    Private WriteFailed As Boolean = False
     Private asyncHandle As IAsyncResult
     Private Const DefaultSuffix As String = vbCrLf
     ''' <summary>Defines if the port is open or closed (read only)</summary>
@@ -76,6 +77,10 @@ Public Class NI4882GPIB
 
                     ' BoardNo and PriAddress are read only here, so changing them takes effect at
                     ' the next Connect.
+                    If portOpenFlag Then
+                        GpibDevice.Dispose()
+                        portOpenFlag = False
+                    End If
                     GpibDevice = New Device(BoardNo, PriAddress)
                     GpibDevice.IOTimeout = TimeoutValue.T3s
                     ' Set only after the device and its 3 s timeout are in place. Every Dispose in
@@ -131,6 +136,7 @@ Public Class NI4882GPIB
         Else
             If portOpenFlag = True Then
                 GpibDevice.Dispose()
+                portOpenFlag = False
             End If
             Return False
         End If
@@ -141,6 +147,7 @@ Public Class NI4882GPIB
         Try
             If portOpenFlag Then
                 GpibDevice.Dispose()
+                portOpenFlag = False
             End If
         Catch ex As System.Exception
             Throw ex
@@ -243,18 +250,19 @@ Public Class NI4882GPIB
 
                 Dim txResp As String = ""
                 WriteCompleted = False
+                WriteFailed = False
 
 
                 asyncHandle = GpibDevice.BeginWrite(CommandString, AddressOf OnWriteComplete, Nothing)
 
-                ' WriteCompleted is set only after EndWrite returns without error.
+                ' WriteCompleted is set once EndWrite returns or fails; WriteFailed marks a failure.
                 Do While WriteCompleted = False
 
                     'give an opportunity for other events to occur
                     Application.DoEvents()
 
                 Loop
-                SendCMD_Bin_Asynchronous = True
+                SendCMD_Bin_Asynchronous = Not WriteFailed
             End If
 
         Catch ex As System.Exception
@@ -281,6 +289,8 @@ Public Class NI4882GPIB
             WriteCompleted = True
 
         Catch txError
+            WriteFailed = True
+            WriteCompleted = True
             MessageBox.Show(txError.Message)
             Exit Sub
         End Try
