@@ -114,7 +114,7 @@ Public Class VISAASRL
                     mbSession.BaudRate = 9600
                     mbSession.DataBits = 8
                     mbSession.Parity = Ivi.Visa.SerialParity.None
-                    mbSession.StopBits = CType(0, Ivi.Visa.SerialStopBitsMode)
+                    mbSession.StopBits = Ivi.Visa.SerialStopBitsMode.One
                     ' Reads end at LF (character 10). ReadString in SendQuery and ReadIncomBytes
                     ' depends on this to stop without waiting for the timeout.
                     mbSession.ReadTermination = Ivi.Visa.SerialTerminationMethod.TerminationCharacter
@@ -130,6 +130,7 @@ Public Class VISAASRL
                 Catch ex As InvalidCastException
                     MessageBox.Show("Resource selected must be a message-based session")
                 Catch ex As Reflection.TargetInvocationException
+                    MessageBox.Show(If(ex.InnerException, ex).ToString())
                 Catch ex As Exception
                     MessageBox.Show(ex.ToString())
                 Finally
@@ -147,6 +148,7 @@ Public Class VISAASRL
                 Else
                     If portOpenFlag Then
                         Me.mbSession.Dispose()
+                        portOpenFlag = False
                     End If
 
                     Throw ex
@@ -161,6 +163,7 @@ Public Class VISAASRL
         Else
             If portOpenFlag Then
                 Me.mbSession.Dispose()
+                portOpenFlag = False
             End If
             Return False
         End If
@@ -250,7 +253,7 @@ Public Class VISAASRL
 
         Try
             ReDim InByte(strCnt - 1)
-            InByte = mbSession.RawIO.Read(Length)
+            InByte = If(Length > 0, mbSession.RawIO.Read(Length), mbSession.RawIO.Read())
             If InByte Is Nothing Then Return False
             Return True
         Catch ex As TimeoutException
