@@ -97,6 +97,10 @@ Namespace NationalInstruments.Visa
             If u.StartsWith("USB") Then Return New UsbSession(name)
             Return New MessageBasedSession(name, If(u.StartsWith("TCPIP"), HardwareInterfaceType.Tcp, HardwareInterfaceType.Gpib))
         End Function
+
+        ' Sessions own their connections, so the manager has nothing to release.
+        Public Sub Dispose()
+        End Sub
     End Class
 
     ''' <summary>

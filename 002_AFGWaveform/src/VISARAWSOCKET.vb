@@ -64,8 +64,13 @@ Public Class VISARAWSOCKET
         Do
             RetryOperation = False
             Try
-                ' A new ResourceManager is made on each attempt.
-                rm = New ResourceManager
+                ' A ResourceManager is made once and reused on later attempts.
+                If rm Is Nothing Then rm = New ResourceManager
+                If Me.mbSession IsNot Nothing Then
+                    Me.mbSession.Dispose()
+                    Me.mbSession = Nothing
+                End If
+                portOpenFlag = False
 
                 Try
                     ' PortName must name a TCPIP socket resource. Any other session type fails the
@@ -84,7 +89,7 @@ Public Class VISARAWSOCKET
 
                     mbSession.SendEndEnabled = True
                     ' Set only after every setting above succeeded. Every Dispose in this class is
-                    ' guarded by this flag.
+                    ' guarded by the session field.
                     portOpenFlag = True
 
                 Catch e As System.InvalidCastException
@@ -116,9 +121,11 @@ Public Class VISARAWSOCKET
                     'IOException so I check the IDN
 
                 Else
-                    If portOpenFlag = True Then
+                    If Me.mbSession IsNot Nothing Then
                         Me.mbSession.Dispose()
+                        Me.mbSession = Nothing
                     End If
+                    portOpenFlag = False
                     Throw ex
                 End If
 
@@ -131,9 +138,11 @@ Public Class VISARAWSOCKET
                 InStr(CommandResponse, "FGX", CompareMethod.Text) Then
             Return True
         Else
-            If portOpenFlag = True Then
+            If Me.mbSession IsNot Nothing Then
                 Me.mbSession.Dispose()
+                Me.mbSession = Nothing
             End If
+            portOpenFlag = False
             Return False
         End If
 
@@ -141,8 +150,14 @@ Public Class VISARAWSOCKET
     ''' <summary>Disconnects from the instrument</summary>
     Public Sub Disconnect()
         Try
-            If portOpenFlag Then
+            If mbSession IsNot Nothing Then
                 mbSession.Dispose()
+                mbSession = Nothing
+            End If
+            portOpenFlag = False
+            If rm IsNot Nothing Then
+                rm.Dispose()
+                rm = Nothing
             End If
         Catch ex As System.Exception
             Throw ex
@@ -230,7 +245,11 @@ Public Class VISARAWSOCKET
         Try
 
             ReDim InByte(0 To k - 1)
-            InByte = CType(mbSession.RawIO.Read(Length), Byte())
+            If Length = 0 Then
+                InByte = CType(mbSession.RawIO.Read(), Byte())
+            Else
+                InByte = CType(mbSession.RawIO.Read(Length), Byte())
+            End If
             ' A Nothing result and any exception both give False. Exceptions are also logged.
             If InByte Is Nothing Then
                 Return False
