@@ -59,6 +59,9 @@ ResourceNameRetry:
         Do
             bRetry = False
             Try
+                If rm IsNot Nothing Then
+                    rm.Dispose()
+                End If
                 rm = New NationalInstruments.Visa.ResourceManager
 Reopen:
                 ' Errors from opening are shown here and not passed on. bnisOpen then stays False,
@@ -94,6 +97,7 @@ Reopen:
                 Else
                     If bnisOpen Then
                         mbSession.Dispose()
+                        bnisOpen = False
                     End If
                     Throw ex
                 End If
@@ -106,6 +110,7 @@ Reopen:
         Else
             If bnisOpen Then
                 mbSession.Dispose()
+                bnisOpen = False
             End If
             Return False
         End If
@@ -117,6 +122,7 @@ Reopen:
             If bnisOpen Then
                 Delay(200)
                 mbSession.Dispose()
+                bnisOpen = False
             End If
         Catch ex As Exception
             Throw ex
