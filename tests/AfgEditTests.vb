@@ -164,6 +164,11 @@ Public Class AfgEditTests
         Dim h = Dialog(Of dlgHarmonic)(main, Sub() main.HarmonicToolStripMenuItem.PerformClick())
         Run(h, Sub() h.Harmonic_EditTab.Rows(1).Cells(1).Value = 20)
         ChooseFile(h, h.Harmonic_File_Save, csv)
+        WaitUntil(h, Function() File.Exists(csv))
+        Run(h, Sub()
+                   Assert.True(h.Visible)
+                   h.btnCancel.PerformClick()
+               End Sub)
         Closed(h)
         Assert.Equal({"Order;Content [%];Phase [deg];", "2;30;0;", "3;20;0;", "4;0;0;"}, File.ReadAllLines(csv).Take(4).ToArray())
 

@@ -133,7 +133,7 @@ Partial Class dlgHarmonic
         'Harmonic_File_Save
         '
         Me.Harmonic_File_Save.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.Harmonic_File_Save.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Harmonic_File_Save.DialogResult = System.Windows.Forms.DialogResult.None
         Me.Harmonic_File_Save.Location = New System.Drawing.Point(163, 8)
         Me.Harmonic_File_Save.Name = "Harmonic_File_Save"
         Me.Harmonic_File_Save.Size = New System.Drawing.Size(67, 24)
