@@ -143,6 +143,7 @@ Public Class dlgHarmonic
                                        MP.CYtoPix((EditTop)), _
                                        MP.CWtoPix(EditWidth), _
                                        MP.CHtoPix(EditHeight))
+            pnlBrush.Dispose()
 
             ' First: Draw the horizontal grid 
             MyPen.Color = GridPrimaryColor
@@ -285,6 +286,8 @@ Public Class dlgHarmonic
             MsgBox(ex.ToString)
         Finally
             If Not tmpCursor Is Nothing Then Me.Cursor = tmpCursor
+            If Not FT Is Nothing Then FT.Dispose()
+            MyPen.Dispose()
         End Try
 
     End Sub
@@ -298,6 +301,7 @@ Public Class dlgHarmonic
         PointCount = 4096
 
         DrawPreviewGraphic(g)
+        g.Dispose()
 
     End Sub
 
@@ -520,10 +524,12 @@ Public Class dlgHarmonic
                     Harmonic_EditTab.Update()
                     While Not sr.EndOfStream
                         Dim tmpStr As String = sr.ReadLine
-                        ' Every data line needs at least three fields, order;content;phase.
+                        ' Lines with fewer than three fields, order;content;phase, are skipped.
                         Dim strings As String() = tmpStr.Split(";")
-                        Harmonic_EditTab.Rows.Add(i + 1, strings(1), strings(2))
-                        i += 1
+                        If strings.Length >= 3 Then
+                            Harmonic_EditTab.Rows.Add(i + 1, strings(1), strings(2))
+                            i += 1
+                        End If
                     End While
                     Harmonic_EditTab.Update()
                     DrawGraphic()
