@@ -49,6 +49,12 @@ Public Class AfgInstrumentTests
             inst.WaitFor("*IDN?")
             Assert.Equal("12", AFGWaveform.My.MySettings.Default.NI4882GPIBName)
             WaitUntil(main, Function() Messages.Contains("Connected Error!"))
+            WaitUntil(dlg, Function() dlg.OK_Button.Enabled)
+            Run(dlg, Sub()
+                         Assert.True(dlg.Visible)
+                         dlg.Cancel_Button.PerformClick()
+                     End Sub)
+            WaitUntil(main, Function() Not dlg.Visible)
         End Using
     End Sub
 

@@ -16,7 +16,7 @@ Partial Public Class dlgOption
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Try
             ' Disabled while the test connection runs so a second click cannot start another test.
-            ' It is re-enabled on every exit path, including a swallowed exception.
+            ' It is re-enabled on every exit path, including an exception.
             OK_Button.Enabled = False
             ' Both the serial port name and the VISA name come from the same combo, and the
             ' current model decides which one is used for the test.
@@ -29,10 +29,9 @@ Partial Public Class dlgOption
             My.Settings.NI4882GPIBName = NI4882GPIBDescript
             My.Settings.VBSOCKETIP = VBSOCKETIP
 
-            ' Settings and the dialog result are stored before the connection test, so a failed
-            ' test still keeps the chosen values.
-            Me.DialogResult = System.Windows.Forms.DialogResult.OK
-            Me.Close()
+            ' Settings are stored before the connection test, so a failed test still keeps the
+            ' chosen values. The dialog result is set to OK only when the test passes; after a
+            ' failed test the dialog stays open.
             ' The radio button handlers set these menu checks, so they decide which interface is
             ' tested.
             If mdiMain.GPIBToolStripMenuItem.Checked = True Then
@@ -42,6 +41,7 @@ Partial Public Class dlgOption
                 If xNI4882GPIB.Connect Then
                     xNI4882GPIB.Disconnect()
                     Call Delay(100)
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Close()
                 Else
                     MsgBox("Connected Error!")
@@ -60,6 +60,7 @@ Partial Public Class dlgOption
 
                             xVISAASRL.Disconnect()
                             Call Delay(100)
+                            Me.DialogResult = System.Windows.Forms.DialogResult.OK
                             Me.Close()
                         Else
                             MsgBox("Connected Error!")
@@ -70,6 +71,7 @@ Partial Public Class dlgOption
                         If xVISAASRL.Connect Then
                             xVISAASRL.Disconnect()
                             Call Delay(100)
+                            Me.DialogResult = System.Windows.Forms.DialogResult.OK
                             Me.Close()
                         Else
                             MsgBox("Connected Error!")
@@ -80,6 +82,7 @@ Partial Public Class dlgOption
                         If xVBCOM.Connect Then
                             xVBCOM.Disconnect()
                             Call Delay(100)
+                            Me.DialogResult = System.Windows.Forms.DialogResult.OK
                             Me.Close()
                         Else
                             MsgBox("Connected Error!")
@@ -92,6 +95,7 @@ Partial Public Class dlgOption
                 If xVBSOCKET.ConnectDevice() Then
                     xVBSOCKET.Disconnect()
                     Call Delay(100)
+                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Close()
                 Else
                     MsgBox("Connected Error!")
@@ -100,6 +104,7 @@ Partial Public Class dlgOption
             OK_Button.Enabled = True
 
         Catch exp As Exception
+            MsgBox(exp.Message)
             OK_Button.Enabled = True
         End Try
     End Sub
@@ -160,10 +165,10 @@ Partial Public Class dlgOption
             VBCOMPortName = cboComPort.Text
             VISA_Name = cboComPort.Text
         End If
-        If cboComPort.Items.Count >= 1 Then
+        If cboComPort.Items.Count >= 1 And cboComPort.SelectedIndex = -1 Then
             cboComPort.SelectedIndex = 0
         End If
-        If cboGPIBDescript.Items.Count >= 1 Then
+        If cboGPIBDescript.Items.Count >= 1 And cboGPIBDescript.SelectedIndex = -1 Then
             cboGPIBDescript.SelectedIndex = 0
         End If
 
