@@ -31,6 +31,8 @@ Public Class dlgSelectAFG
                 Case "AFG-3021/AFG-3031"
                     mdiMain.ImportAFGToolStripButton.Enabled = True
                     mdiMain.ImportAFGToolStripMenuItem.Enabled = True
+                    mdiMain.ImportAFGToolStripButton.Visible = True
+                    mdiMain.ImportAFGToolStripMenuItem.Visible = True
                     ' Each model sets the same globals, so a new branch must assign all of them.
                     ' Otherwise values from an earlier choice are left in place.
                     SampRateMax = 250 'MHz
@@ -41,11 +43,17 @@ Public Class dlgSelectAFG
                     mdiMain.GPIBToolStripMenuItem.Enabled = True
                     mdiMain.USBToolStripMenuItem.Enabled = True
                     mdiMain.LANToolStripMenuItem.Enabled = True
+                    dlgOption.GPIBRBtn.Visible = True
+                    dlgOption.cboGPIBDescript.Visible = True
+                    dlgOption.LANRBtn.Visible = True
+                    dlgOption.cboLANText.Visible = True
                     ' SelectChannel is either "SOUR1:" or empty, depending on the model.
                     SelectChannel = ""
                 Case "AFG-3022/AFG-3032"
                     mdiMain.ImportAFGToolStripButton.Enabled = True
                     mdiMain.ImportAFGToolStripMenuItem.Enabled = True
+                    mdiMain.ImportAFGToolStripButton.Visible = True
+                    mdiMain.ImportAFGToolStripMenuItem.Visible = True
                     SampRateMax = 250 'MHz
                     selectvalue = 0
                     DefaultPoints = 8388608 '=2^23
@@ -54,6 +62,10 @@ Public Class dlgSelectAFG
                     mdiMain.GPIBToolStripMenuItem.Enabled = True
                     mdiMain.USBToolStripMenuItem.Enabled = True
                     mdiMain.LANToolStripMenuItem.Enabled = True
+                    dlgOption.GPIBRBtn.Visible = True
+                    dlgOption.cboGPIBDescript.Visible = True
+                    dlgOption.LANRBtn.Visible = True
+                    dlgOption.cboLANText.Visible = True
                     SelectChannel = "SOUR1:"
 
                     'therer are two channel ,so dlgMaxEditLength.show
@@ -65,6 +77,8 @@ Public Class dlgSelectAFG
                 Case "AFG-3051/AFG-3081"
                     mdiMain.ImportAFGToolStripButton.Enabled = True
                     mdiMain.ImportAFGToolStripMenuItem.Enabled = True
+                    mdiMain.ImportAFGToolStripButton.Visible = True
+                    mdiMain.ImportAFGToolStripMenuItem.Visible = True
                     SampRateMax = 200 'MHz
                     selectvalue = 0
                     DefaultPoints = 1048576 '=2^20
@@ -73,15 +87,17 @@ Public Class dlgSelectAFG
                     mdiMain.GPIBToolStripMenuItem.Enabled = True
                     mdiMain.USBToolStripMenuItem.Enabled = True
                     mdiMain.LANToolStripMenuItem.Enabled = False
-                    ' This handler only ever hides the dlgOption connection controls and never
-                    ' makes them visible again.
+                    ' Each branch shows the dlgOption connection controls of the interfaces it
+                    ' enables and hides the others.
+                    dlgOption.GPIBRBtn.Visible = True
+                    dlgOption.cboGPIBDescript.Visible = True
                     dlgOption.LANRBtn.Visible = False
                     dlgOption.cboLANText.Visible = False
                     SelectChannel = ""
 
                 Case "AFG-2225"
-                    ' These branches hide the import controls, while the AFG-3000 branches only
-                    ' set Enabled and never set Visible.
+                    ' These branches hide the import controls, and the AFG-3000 branches make
+                    ' them visible again.
                     mdiMain.ImportAFGToolStripButton.Visible = False
                     mdiMain.ImportAFGToolStripMenuItem.Visible = False
                     SampRateMax = 20 'MHz
@@ -149,6 +165,8 @@ Public Class dlgSelectAFG
                     mdiMain.LANToolStripMenuItem.Enabled = True
                     dlgOption.GPIBRBtn.Visible = False
                     dlgOption.cboGPIBDescript.Visible = False
+                    dlgOption.LANRBtn.Visible = True
+                    dlgOption.cboLANText.Visible = True
                     SelectChannel = "SOUR1:"
 
                 Case "MFG-2260MFA/MFG-2260MRA"
@@ -164,6 +182,8 @@ Public Class dlgSelectAFG
                     mdiMain.LANToolStripMenuItem.Enabled = True
                     dlgOption.GPIBRBtn.Visible = False
                     dlgOption.cboGPIBDescript.Visible = False
+                    dlgOption.LANRBtn.Visible = True
+                    dlgOption.cboLANText.Visible = True
                     SelectChannel = "SOUR1:"
 
                 ' The "AFG-2000/AFG-2100 Series" item has no Case of its own and lands here, as
