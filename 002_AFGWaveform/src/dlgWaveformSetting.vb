@@ -370,7 +370,7 @@ Public Class dlgWaveformSetting
             If n <= 0 Then n = 10
 
             ' The labels add ActiveForm1.InsertPosition so they show indices in the target
-            ' waveform. With no ActiveForm1 this throws, and the Catch below reports it.
+            ' waveform. With no ActiveForm1 the labels show the plain preview indices.
             For degreenum = 0 To n
                 myx = l + degreenum * EditWidth / n
                 MP.MyGraphic.DrawLine(PenGrid, MP.CXtoPix(myx), _
@@ -378,7 +378,7 @@ Public Class dlgWaveformSetting
                                       MP.CXtoPix(myx), MP.CYtoPix(EditTop))
 
                 ' Draw Legend Vertical Line
-                BubbleText = CInt(myx + ActiveForm1.InsertPosition)
+                If ActiveForm1 IsNot Nothing Then BubbleText = CInt(myx + ActiveForm1.InsertPosition) Else BubbleText = CInt(myx)
 
                 mysize = TextRenderer.MeasureText(BubbleText, myfont)
                 ' The last label is pulled left by about one character plus half its width so it
@@ -488,6 +488,9 @@ Public Class dlgWaveformSetting
             If cur IsNot Nothing Then
                 Me.Cursor = cur
             End If
+            If myfont IsNot Nothing Then myfont.Dispose()
+            If bh IsNot Nothing Then bh.Dispose()
+            PenGrid.Dispose()
         End Try
     End Sub
 
@@ -508,6 +511,7 @@ Public Class dlgWaveformSetting
         WaveFormProgressBar.BringToFront()
         WaveFormProgressBar.Visible = True
         DrawPreviewGraphic(g)
+        g.Dispose()
 
     End Sub
 
@@ -911,6 +915,7 @@ Public Class dlgWaveformSetting
                         Next
 
                     Next
+                    ActiveForm1.Pseudoternary_Last0Level = newLogicValue
                     '*****************************************************************************
                     'Name       :  Manchester System
                     '******************************************************************************
@@ -1355,8 +1360,8 @@ Public Class dlgWaveformSetting
 
                 StopBit = Val(cboStopBit.Text)
 
-                If nupdnBitPoint.Value * (Val(cboBits.Text) + StopBit + ParityBit) > DefaultPoints Then
-                    nupdnBitPoint.Value = Fix(DefaultPoints / (Val(cboBits.Text) + StopBit + ParityBit))
+                If nupdnBitPoint.Value * (Val(cboBits.Text) + StopBit + ParityBit + 1) > DefaultPoints Then
+                    nupdnBitPoint.Value = Fix(DefaultPoints / (Val(cboBits.Text) + StopBit + ParityBit + 1))
                 Else
                     ' Do Nothing
                 End If
