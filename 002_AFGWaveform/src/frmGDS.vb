@@ -47,12 +47,14 @@ Public Class frmGDS
         Call DrawGridWave(GDSCanvas, e.Graphics, picWave.ClientSize.Width, picWave.ClientSize.Height, EditLeft, EditTop, EditWidth, EditHeight, GDSWave, Me.BackColor, 10)
         ' The blue box starts at mid-width, spans 0.16384 of the plotted width and covers the full
         ' edit height.
-        e.Graphics.DrawRectangle(New Pen(Color.Blue, 2), GDSCanvas.CXtoPix(EditWidth * 0.5), GDSCanvas.CYtoPix(EditTop), CInt(GDSCanvas.CWtoPix(EditWidth) * 0.16384), GDSCanvas.CHtoPix(EditHeight))
-        ' These three yellow lines form a triangle. Its base sits at EditTop + 20, ±5% of the
-        ' width around the centre, and its apex is 5% of the height below EditTop.
-        e.Graphics.DrawLine(New Pen(Color.Yellow, 5), GDSCanvas.CXtoPix(EditWidth * 0.5 - EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20), GDSCanvas.CXtoPix(EditWidth * 0.5 + EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20))
-        e.Graphics.DrawLine(New Pen(Color.Yellow, 5), GDSCanvas.CXtoPix(EditWidth * 0.5 - EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20), GDSCanvas.CXtoPix(EditWidth * 0.5), GDSCanvas.CYtoPix(EditTop - EditHeight * 0.05))
-        e.Graphics.DrawLine(New Pen(Color.Yellow, 5), GDSCanvas.CXtoPix(EditWidth * 0.5 + EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20), GDSCanvas.CXtoPix(EditWidth * 0.5), GDSCanvas.CYtoPix(EditTop - EditHeight * 0.05))
+        Using BluePen As New Pen(Color.Blue, 2), YellowPen As New Pen(Color.Yellow, 5)
+            e.Graphics.DrawRectangle(BluePen, GDSCanvas.CXtoPix(EditWidth * 0.5), GDSCanvas.CYtoPix(EditTop), CInt(GDSCanvas.CWtoPix(EditWidth) * 0.16384), GDSCanvas.CHtoPix(EditHeight))
+            ' These three yellow lines form a triangle. Its base sits at EditTop + 20, ±5% of the
+            ' width around the centre, and its apex is 5% of the height below EditTop.
+            e.Graphics.DrawLine(YellowPen, GDSCanvas.CXtoPix(EditWidth * 0.5 - EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20), GDSCanvas.CXtoPix(EditWidth * 0.5 + EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20))
+            e.Graphics.DrawLine(YellowPen, GDSCanvas.CXtoPix(EditWidth * 0.5 - EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20), GDSCanvas.CXtoPix(EditWidth * 0.5), GDSCanvas.CYtoPix(EditTop - EditHeight * 0.05))
+            e.Graphics.DrawLine(YellowPen, GDSCanvas.CXtoPix(EditWidth * 0.5 + EditWidth * 0.05), GDSCanvas.CYtoPix(EditTop + 20), GDSCanvas.CXtoPix(EditWidth * 0.5), GDSCanvas.CYtoPix(EditTop - EditHeight * 0.05))
+        End Using
     End Sub
 
 
@@ -278,8 +280,8 @@ Public Class frmGDS
         OpenDialog.Filter = "GDS-3000 files (*.CSV)|*.CSV"
         If OpenDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             inpStream = New IO.StreamReader(OpenDialog.FileName)
-
+            inpStream.Close()
         End If
-
+        OpenDialog.Dispose()
     End Sub
 End Class
