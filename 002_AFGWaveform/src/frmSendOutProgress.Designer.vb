@@ -368,7 +368,7 @@ Partial Class frmSendOutProgress
         '
         Me.Selected_ARB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Selected_ARB.FormattingEnabled = True
-        Me.Selected_ARB.Items.AddRange(New Object() {"ARB1", "ARB2", "ARB3", "ARB4", "ARB5", "ARB6", "ARB7", "ARB8", "ARB9", "ARB10", "ARB11", "ARB12", "ARB13", "ARB14", "ARB15"})
+        Me.Selected_ARB.Items.AddRange(New Object() {"ARB1", "ARB2", "ARB3", "ARB4", "ARB5", "ARB6", "ARB7", "ARB8", "ARB9", "ARB10", "ARB11", "ARB12", "ARB13", "ARB14", "ARB15", "ARB16"})
         Me.Selected_ARB.Location = New System.Drawing.Point(293, 147)
         Me.Selected_ARB.Name = "Selected_ARB"
         Me.Selected_ARB.Size = New System.Drawing.Size(89, 22)
