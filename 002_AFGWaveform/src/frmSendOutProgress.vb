@@ -396,10 +396,11 @@ Public Class frmSendOutProgress
                 End If
 
                 j = 0
-                ' t5 is the wave length counted in sections, and each section's share of the bar
-                ' is scaled by it. Example: 2,097,152 points give t5 = 2. The first section fills
-                ' 0 to 50, and the second, starting from t4 = 50, fills 50 to 100.
-                t5 = WaveLength / SectionLength
+                ' t5 is the number of sections, a partial last section counting as one, and each
+                ' section's share of the bar is scaled by it. Example: 2,097,152 points give t5 = 2.
+                ' The first section fills 0 to 50, and the second, starting from t4 = 50, fills 50
+                ' to 100.
+                t5 = Math.Ceiling(WaveLength / SectionLength)
                 t4 = 0
                 t2 = 0
                 tm1 = timeGetTime
@@ -721,6 +722,7 @@ Public Class frmSendOutProgress
                         ThisTimePoints = RemainPoints
                     End If
 
+                    numString = ""
                     For i = 0 To ThisTimePoints - 1
                         aaa = StartPoint + i + j * SectionLength
                         ' Str puts a leading space before non-negative numbers and Fix truncates
@@ -1278,9 +1280,9 @@ Public Class frmSendOutProgress
             Do Until ((ReadSuccess) Or ii >= 5)
                 CountInitVal = 1
                 Try
-                    ' This uses whatever AFG already holds and creates no connection object. If
-                    ' connect throws, AFG is set to Nothing, so later attempts throw too and the
-                    ' failure message follows.
+                    ' Each attempt creates a VBCOM connection, as the 2000-series send routines do.
+                    AFG = New VBCOM
+                    AFG.PortName = VBCOMPortName
                     If AFG.connect Then
                         ReadSuccess = True
                     Else
@@ -1316,7 +1318,11 @@ Public Class frmSendOutProgress
                     End If
                     ' Each request asks for ReadLength points starting at ImportStart + (jj − 1) ×
                     ' SectionLength. ImportStart is set by btnImport_Click.
-                    AFG.SendCMD(SelectChannel & "DATA:READ " & vStart & "," & ReadLength, vbCrLf)
+                    If SelectChannel = "RF:" Then
+                        AFG.SendCMD("SOUR3:DATA:READ " & vStart & "," & ReadLength, vbCrLf)
+                    Else
+                        AFG.SendCMD(SelectChannel & "DATA:READ " & vStart & "," & ReadLength, vbCrLf)
+                    End If
                     AFG.delay(300)
 
                     tmp = 0
