@@ -136,9 +136,9 @@ Partial Public Class mdiMain
                 CurrentFileName = OpenFileDialog.FileName
                 FileFolder = My.Computer.FileSystem.GetParentPath(CurrentFileName)
 
-                ' Option Compare Text does not affect String.EndsWith. Only all-upper and
-                ' all-lower extensions match these tests.
-                If CurrentFileName.EndsWith(".CSV") Or CurrentFileName.EndsWith(".csv") Then
+                ' Option Compare Text does not affect String.EndsWith, so these tests ask for
+                ' a case-insensitive comparison.
+                If CurrentFileName.EndsWith(".CSV", StringComparison.OrdinalIgnoreCase) Then
                     If ReadArbFile(CurrentFileName, Pts) = False Then Exit Sub
                     If languageOK = True Then
                         s = "Do you want to open a new window?"
@@ -146,21 +146,21 @@ Partial Public Class mdiMain
                         s = "开启一个新窗口？"
                     End If
 
-                ElseIf CurrentFileName.EndsWith(".TXT") Or CurrentFileName.EndsWith(".txt") Then
+                ElseIf CurrentFileName.EndsWith(".TXT", StringComparison.OrdinalIgnoreCase) Then
                     If ReadArbTxtFile(CurrentFileName, Pts) = False Then Exit Sub
                     If languageOK = True Then
                         s = "Do you want to open a new window?"
                     Else
                         s = "开启一个新窗口？"
                     End If
-                ElseIf CurrentFileName.EndsWith(".ARB") Or CurrentFileName.EndsWith(".arb") Then
+                ElseIf CurrentFileName.EndsWith(".ARB", StringComparison.OrdinalIgnoreCase) Then
                     If Read_DALVIREN_ArbFile(CurrentFileName, Pts) = False Then Exit Sub
                     If languageOK = True Then
                         s = "Do you want to open a new window?"
                     Else
                         s = "开启一个新窗口？"
                     End If
-                ElseIf CurrentFileName.EndsWith(".WDB") Or CurrentFileName.EndsWith(".wdb") Then
+                ElseIf CurrentFileName.EndsWith(".WDB", StringComparison.OrdinalIgnoreCase) Then
                     If Read_APS_ArbFile(CurrentFileName, Pts) = False Then Exit Sub
                     If languageOK = True Then
                         s = "Do you want to open a new window?"
@@ -169,7 +169,7 @@ Partial Public Class mdiMain
                     End If
                 End If
 
-                If MsgBox(s, vbYesNo, Nothing) = vbYes Then
+                If ActiveMdiChild Is Nothing OrElse MsgBox(s, vbYesNo, Nothing) = vbYes Then
 
                     ' SampRateMax is held in MHz, so it is scaled here. With 20 the limit is
                     ' 20,000,000 Sa/s. This check runs only on the new-window path; the paste
@@ -221,7 +221,7 @@ Partial Public Class mdiMain
                         T_GenWave.InsertPosition = 0
                     End If
                     ' Exactly Pts.Length values are copied. A destination shorter than that
-                    ' throws, and that is reported by the single catch below with its fixed text.
+                    ' throws, and that is reported by the single catch below.
                     Array.Copy(Pts, 0, T_GenWave.Pts, 0, Pts.Length)
                     ' The edit width never drops below 8 points. For example, EndPosition 3 gives
                     ' 8, and 4095 gives 4096.
@@ -242,7 +242,7 @@ Partial Public Class mdiMain
                 End If
             End If
         Catch ex As Exception
-            MsgBox("Out Of Memory Exception", vbOKOnly, "Error")
+            MsgBox(ex.Message, vbOKOnly, "Error")
         End Try
 
     End Sub
@@ -280,9 +280,9 @@ Partial Public Class mdiMain
                 ' Only the Open dialog starts in FileFolder. The Save dialog always starts in
                 ' Documents.
                 FileFolder = My.Computer.FileSystem.GetParentPath(CurrentFileName)
-                If CurrentFileName.EndsWith(".ARB") Or CurrentFileName.EndsWith(".arb") Then
+                If CurrentFileName.EndsWith(".ARB", StringComparison.OrdinalIgnoreCase) Then
                     Write_DALVIREN_ArbFile(CurrentFileName, ActiveForm1.Pts, SelectStart, SelectEnd, aStart)
-                ElseIf CurrentFileName.EndsWith(".TXT") Or CurrentFileName.EndsWith(".txt") Then
+                ElseIf CurrentFileName.EndsWith(".TXT", StringComparison.OrdinalIgnoreCase) Then
                     Write_DALVIREN_ArbTxtFile(CurrentFileName, ActiveForm1.Pts, SelectStart, SelectEnd, aStart)
                 End If
 
@@ -305,7 +305,7 @@ Partial Public Class mdiMain
                         s = "波形保存于："
                     End If
 
-                    MsgBox(s & "" & CurrentFileName & """.")
+                    MsgBox(s & """" & CurrentFileName & """.")
                 End If
 
             End If
