@@ -25,7 +25,7 @@ Partial Public Class mdiMain
         Dim dummy As Boolean = False
         Dim badSave As Boolean = False
         Dim errstr As String
-        Dim ArbReader As FileStream = New FileStream(FileName, FileMode.Open)
+        Dim ArbReader As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
         Dim BinReader As BinaryReader = New BinaryReader(ArbReader)
 
         Dim style As System.Globalization.NumberStyles
@@ -223,7 +223,7 @@ EndPW:
                     ' All three tests must pass: the name field, FlagB equal to 3, and the
                     ' checksum matching the sum of the preceding 64 + 8192 = 8256 bytes. Option
                     ' Compare Text makes the name comparison case-insensitive.
-                    If (strArbName <> "ARB") Or (FlagB <> &H3S) Or intChecksum <> FileChecksum Then
+                    If (Mid(strArbName, 1, 3) <> "ARB") Or (FlagB <> &H3S) Or intChecksum <> FileChecksum Then
                         If languageOK = True Then
                             errstr = "File format error!"
                         Else
@@ -259,7 +259,7 @@ EndNormal:
 
         Dim dummy As Boolean = False
         Dim badSave As Boolean = False
-        Dim ArbReader As FileStream = New FileStream(FileName, FileMode.Open)
+        Dim ArbReader As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
         Dim BinReader As BinaryReader = New BinaryReader(ArbReader)
 
         Dim rawHeader() As Byte
@@ -467,6 +467,9 @@ NotOldFormat:
             Catch ex As Exception
                 Return False
             Finally
+                If arbStreamReader IsNot Nothing Then
+                    arbStreamReader.Close()
+                End If
                 If arbDataReader IsNot Nothing Then
                     arbDataReader.Close()
                 End If
@@ -606,12 +609,12 @@ EndSub:
         System.Globalization.NumberStyles.AllowThousands
         If ActiveMdiChild Is Nothing Then Exit Sub
 
-        i = Long.Parse(SelectedXToolStripTextBox.Text, style)       'instead of val
-        j = Long.Parse(SelectedXLengthToolStripTextBox.Text, style)
+        If Not Long.TryParse(SelectedXToolStripTextBox.Text, style, Nothing, i) Then Exit Sub 'instead of val
+        If Not Long.TryParse(SelectedXLengthToolStripTextBox.Text, style, Nothing, j) Then Exit Sub
 
-        k = Long.Parse(SelectedYToolStripTextBox.Text, style)
-        m = Long.Parse(SelectedYStopToolStripTextBox.Text, style)
-        i = Long.Parse(SelectedXToolStripTextBox.Text, Globalization.NumberStyles.AllowThousands)
+        If Not Long.TryParse(SelectedYToolStripTextBox.Text, style, Nothing, k) Then Exit Sub
+        If Not Long.TryParse(SelectedYStopToolStripTextBox.Text, style, Nothing, m) Then Exit Sub
+        i = Long.Parse(SelectedXToolStripTextBox.Text, style)
 
 
         ' A negative length selects backward: start 100 with length -30 becomes start 70, length
