@@ -96,8 +96,8 @@ Partial Public Class MainForm1
         If Not IsNothing(flexSPAR.Item(1, "aps_acv")) Then
             strSPAR = strSPAR.Replace("?ACVOL?", CDbl(flexSPAR.Item(1, "aps_acv")).ToString(CultureInfo.InvariantCulture))
         Else
-            ' The message does not stop the method; the command is still built and sent
-            ' afterwards.
+            ' The message does not stop the building; the placeholder left stops the upload before
+            ' the command is sent.
             MsgBox("The " & i.ToString & "th " & flexSPAR.Cols("aps_acv").Caption & " value is empty!", MsgBoxStyle.Critical)
         End If
 
@@ -157,6 +157,8 @@ Partial Public Class MainForm1
             MsgBox("The " & i.ToString & "th " & flexCPAR.Cols("stp_on_phase").Caption & " value is empth!", MsgBoxStyle.Critical)
         End If
 
+        ' A placeholder left by an empty cell stops the upload before a malformed command is sent.
+        If strSPAR.Contains("?") Then Exit Sub
         oConn.sendCmd(strSPAR)
 
 
@@ -248,6 +250,7 @@ Partial Public Class MainForm1
                 MsgBox("The " & intStep.ToString & "th " & flexSPAR.Cols("aps_wave").Caption & " value is empth!", MsgBoxStyle.Critical)
             End If
 
+            If strSPAR.Contains("?") Then Exit Sub
             oConn.sendCmd(strSPAR)
 
             strSPAR = ":SEQ:CPAR ?stp_Step_time?,?stp_on_phase?,?stp_on_phase_Behevior?,?stp_off_phase?,?stp_off_phase_Behvior?,?stp_term_settings?,?stp_jump_step_num?,?stp_jump_behevior?,?stp_jump_count?,?stp_code?,?stp_branch1?,?stp_branch1_behavior?,?stp_branch2?,?stp_branch2_behavior?,OFF"
@@ -285,6 +288,7 @@ Partial Public Class MainForm1
             strSPAR = strSPAR.Replace("?stp_branch2?", flexCPAR.Item(intStep, "stp_branch2").ToString)
             strSPAR = strSPAR.Replace("?stp_branch2_behavior?", Array.IndexOf(arOnOff, flexCPAR.Item(intStep, "stp_branch2_behavior").ToString.ToUpper))
 
+            If strSPAR.Contains("?") Then Exit Sub
             oConn.sendCmd(strSPAR)
 
             ' This check is case-sensitive, unlike the ToUpper lookup above. Rows after an END

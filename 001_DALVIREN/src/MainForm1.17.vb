@@ -99,7 +99,7 @@ Partial Public Class MainForm1
 
         If (Me.Norm1_OnPha_EnCheckBox_sim.Checked) Then
 
-            sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STAR ", Me.Init_OnPha_sim.Value)
+            sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STAR ", Me.Norm1_OnPha_sim.Value)
             sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STAR:ENAB ON")
         Else
             sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STAR:ENAB OFF")
@@ -108,7 +108,7 @@ Partial Public Class MainForm1
 
         If (Me.Norm1_OffPha_EnCheckBox_sim.Checked) Then
 
-            sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STOP ", Me.Init_OffPha_sim.Value)
+            sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STOP ", Me.Norm1_OffPha_sim.Value)
             sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STOP:ENAB ON")
         Else
             sVar = oConn.sendCmd(":SIM:NORM1:PHAS:STOP:ENAB OFF")
@@ -746,6 +746,7 @@ Partial Public Class MainForm1
 
                 End If
 
+                kmsg = 3
                 oPro.Start()
                 kmsg = 5
                 oPro.StartInfo.WindowStyle = ProcessWindowStyle.Normal
@@ -766,6 +767,7 @@ Partial Public Class MainForm1
 
                 Case 3
                     MessageBox.Show("Cannot find ArbitraryWaveform Editor!" & vbCrLf & ex.Message)
+                    If sConnStr <> "" Then oConn.DoCheckConnection(sConnStr)
 
                 Case 4
 

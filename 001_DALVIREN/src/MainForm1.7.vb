@@ -413,7 +413,8 @@ Partial Public Class MainForm1
 
 
     ''' <summary>
-    ''' Disposing this form, including from btnConnCfg_Click, ends the application.
+    ''' Disposing this form ends the application, except from btnConnCfg_Click, which removes this
+    ''' handler first.
     ''' </summary>
     Private Sub MainForm1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Application.Exit()
@@ -464,6 +465,8 @@ Partial Public Class MainForm1
             cmbMode.Text = ""
         End If
         oConn.Show()
+        ' The connection dialog stays open, so this dispose must not end the application.
+        RemoveHandler Me.Disposed, AddressOf MainForm1_Disposed
         Me.Dispose()
 
     End Sub

@@ -554,7 +554,8 @@ Public Class MainFormGSC
     End Sub
 
     ''' <summary>
-    ''' Disposing this form raises Disposed, and that handler calls Application.Exit.
+    ''' Disposing this form raises Disposed, whose handler calls Application.Exit; the handler is
+    ''' removed first, as the connection dialog stays open.
     ''' </summary>
     Private Sub btnConnCfg_Click(sender As System.Object, e As System.EventArgs) Handles btnConnCfg.Click
         oConn.oParent = Me
@@ -562,6 +563,7 @@ Public Class MainFormGSC
             cmbMode.Text = ""
         End If
         oConn.Show()
+        RemoveHandler Me.Disposed, AddressOf MainFormGSC_Disposed
         Me.Dispose()
     End Sub
 

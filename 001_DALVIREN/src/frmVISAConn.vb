@@ -268,6 +268,7 @@ Public Class frmVISAConn
         Dim wfs As New System.IO.FileStream(sFilename, IO.FileMode.Create)
         Dim bw As New System.IO.BinaryWriter(wfs)
         Dim sCmd As String
+        Dim timeout As UInt32 = dev488.TimeoutMilliseconds
         Try
 
             Const MULTIPLIER As Integer = 2
@@ -278,9 +279,8 @@ Public Class frmVISAConn
 
             ' Send the command string to the device
             dev488.FormattedIO.WriteLine(newStr)
-            Dim timeout As UInt32 = dev488.TimeoutMilliseconds
             ' The block read gets twice the session timeout, for example 2000 ms becomes 4000 ms.
-            ' The original value is put back only after the trailing ReadLine below succeeds.
+            ' The original value is put back after the trailing ReadLine below, or in the Catch.
             dev488.TimeoutMilliseconds = timeout * MULTIPLIER
             dev488.FormattedIO.ReadBufferSize = 512
 
@@ -288,7 +288,7 @@ Public Class frmVISAConn
             If dev488.HardwareInterfaceType = HardwareInterfaceType.Serial Then
                 Dim ser As ISerialSession = dev488
                 ' Serial reads must not stop at a termination byte while binary data is arriving.
-                ' The setting is restored right after the block read.
+                ' The setting is restored right after the block read, or in the Catch.
                 ser.ReadTermination = SerialTerminationMethod.None
             End If
 
@@ -315,8 +315,16 @@ Public Class frmVISAConn
             iErrCount = 0
 
         Catch ex As Exception
+            ' A failed read leaves the doubled timeout and no termination, so both are put back
+            ' before the error queue is read.
+            dev488.TimeoutMilliseconds = timeout
+            dev488.TerminationCharacterEnabled = True
+            If dev488.HardwareInterfaceType = HardwareInterfaceType.Serial Then
+                Dim ser As ISerialSession = dev488
+                ser.ReadTermination = SerialTerminationMethod.TerminationCharacter
+            End If
             ' A timeout here does not close the session at once, unlike doQuery. It first asks the
-            ' error queue, while the doubled timeout is still set.
+            ' error queue.
             If TypeOf ex Is IOTimeoutException Then
 
                 sCmd = writeTextBox.Text
@@ -336,8 +344,8 @@ Public Class frmVISAConn
                 MsgBox("A native VISA exception has occurred!" & vbCrLf)
 
                 Dim errCode As Integer = DirectCast(ex, NativeVisaException).ErrorCode
-                MsgBox(vbCrLf & vbTab & "Error code: {0}" & vbCrLf & vbTab _
-                    & "Error name: {1}" & vbCrLf, errCode, NativeErrorCode.GetMacroNameFromStatusCode(errCode))
+                MsgBox(String.Format(vbCrLf & vbTab & "Error code: {0}" & vbCrLf & vbTab _
+                    & "Error name: {1}" & vbCrLf, errCode, NativeErrorCode.GetMacroNameFromStatusCode(errCode)))
                 bDevConnected = False
                 DevClose()
             ElseIf TypeOf ex Is VisaException Then
@@ -785,8 +793,8 @@ Public Class frmVISAConn
         ElseIf TypeOf ex Is NativeVisaException Then
             MsgBox("A native VISA exception has occurred!" & vbCrLf)
             Dim errCode As Integer = DirectCast(ex, NativeVisaException).ErrorCode
-            MsgBox(vbCrLf & vbTab & "Error code: {0}" & vbCrLf & vbTab _
-                & "Error name: {1}" & vbCrLf, errCode, NativeErrorCode.GetMacroNameFromStatusCode(errCode))
+            MsgBox(String.Format(vbCrLf & vbTab & "Error code: {0}" & vbCrLf & vbTab _
+                & "Error name: {1}" & vbCrLf, errCode, NativeErrorCode.GetMacroNameFromStatusCode(errCode)))
             bDevConnected = False
             DevClose()
             Return True

@@ -502,6 +502,16 @@ Public Class GDSSerialPort
                     SerialPort1.Read(inByte, 0, inBytes)
                     If i = 0 Then
                         '----- First bytes contain waveform info & header -----
+                        ' At a low baud rate they can end before "#<n><n digits>"; the rest is
+                        ' appended until the header has arrived or the 30 s limit passes.
+                        Dim hash As Integer = Array.IndexOf(inByte, Convert.ToByte("#"c))
+                        Do While (hash < 0 OrElse hash + 1 >= inByte.Length OrElse hash + 1 + Val(Chr(inByte(hash + 1))) >= inByte.Length) And Math.Abs(timeGetTime() - TotalByteCount) <= 30000
+                            Delay(50)
+                            Dim more As Integer = SerialPort1.BytesToRead
+                            ReDim Preserve inByte(inByte.Length + more - 1)
+                            SerialPort1.Read(inByte, inByte.Length - more, more)
+                            hash = Array.IndexOf(inByte, Convert.ToByte("#"c))
+                        Loop
                         Do
                             LenOfHead += 1
                         Loop While inByte(LenOfHead) <> Convert.ToByte("#"c)

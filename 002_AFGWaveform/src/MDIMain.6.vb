@@ -236,11 +236,11 @@ Partial Public Class mdiMain
     End Sub
 
     Private Sub ExpFreq_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpFreq.TextChanged
-        ' An empty box leaves the frequency and period readouts as they were. Any other text goes
-        ' to Double.Parse, which throws FormatException for text that is not a number in the
-        ' current culture.
+        ' An empty box, or text that is not yet a number in the current culture (a lone "." or
+        ' "-" while typing), leaves the frequency and period readouts as they were.
         If ExpFreq.Text.ToString = "" Then Exit Sub
-        Dim f As Double = Double.Parse(ExpFreq.Text.ToString)
+        Dim f As Double
+        If Not Double.TryParse(ExpFreq.Text.ToString, f) Then Exit Sub
         ' With /, the division is done in floating point even though WaveLength is a Long, so 4096
         ' / 3 is not truncated. Only the size of WaveLength counts, not its sign. Example: f =
         ' 1000 and WaveLength = 8192 give 1000 * 0.5 = 500; WaveLength = 2048 gives 2000. A
@@ -255,14 +255,14 @@ Partial Public Class mdiMain
     End Sub
 
     Private Sub ExpAmpVpp_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpAmpVpp.TextChanged
-        ' All four texts must be non-empty, otherwise the low, high and cursor readouts stay
-        ' unchanged. This handler runs only when the amplitude box changes, not when the selection
-        ' or cursor values change. And evaluates every operand, which costs nothing here because
-        ' each one only compares text.
+        ' All four texts must be non-empty and the amplitude a number, otherwise the low, high and
+        ' cursor readouts stay unchanged. This handler runs only when the amplitude box changes,
+        ' not when the selection or cursor values change. And evaluates every operand, which costs
+        ' nothing here because each one only looks at text.
         If (SelectedYToolStripTextBox.Text.ToString <> "") And _
           (SelectedYStopToolStripTextBox.Text.ToString <> "") And _
           (CursorVerticalValueToolStripLabel.Text.ToString <> "") And _
-          (ExpAmpVpp.Text.ToString <> "") Then
+          IsNumeric(ExpAmpVpp.Text) Then
             Dim hi As Double, lo As Double, c As Double
 
             lo = Double.Parse(SelectedYToolStripTextBox.Text.ToString)
@@ -274,8 +274,7 @@ Partial Public Class mdiMain
             ' Raw sample values are scaled so that 32767 maps to half the peak-to-peak amplitude.
             ' Example: hi = 32767 with Vpp 10 gives 5.0, and lo = -16384 with Vpp 2 gives -0.5.
             ' ExpAmpVpp.Text is a String that is converted to a number implicitly in this
-            ' expression, so amplitude text that is not a number throws InvalidCastException.
-            ' Results are shown with one decimal.
+            ' expression. Results are shown with one decimal.
             MeasLow.Text = FormatNumber(lo / 32767 * (ExpAmpVpp.Text) / 2, 1, , , True)
             MeasHi.Text = FormatNumber(hi / 32767 * (ExpAmpVpp.Text) / 2, 1, , , True)
             CursorVolt.Text = FormatNumber(c / 32767 * (ExpAmpVpp.Text) / 2, 1, , , True)

@@ -130,13 +130,13 @@ Public Class dlgGridlines
         chkGridXAuto.Checked = XGridlineAuto
         chkPrimaryX.Checked = XGridlineVisible
         chkSecondaryX.Checked = XSubGridlineVisible
-        txtPrimaryX.Text = CStr(XGridlineSpacing)
-        txtSecondaryX.Text = CStr(XSubGridlineSpacing)
+        txtPrimaryX.Text = XGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
+        txtSecondaryX.Text = XSubGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
         chkGridYAuto.Checked = YGridlineAuto
         chkPrimaryY.Checked = YGridlineVisible
         chkSecondaryY.Checked = YSubGridlineVisible
-        txtPrimaryY.Text = CStr(YGridlineSpacing)
-        txtSecondaryY.Text = CStr(YSubGridlineSpacing)
+        txtPrimaryY.Text = YGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
+        txtSecondaryY.Text = YSubGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
         lblPrimaryColor.BackColor = GridPrimaryColor
         lblSecondaryColor.BackColor = GridSecondaryColor
         lblBackgroundColor.BackColor = GridBackgroundColor
@@ -168,14 +168,14 @@ Public Class dlgGridlines
         chkGridXAuto.Checked = My.Settings.XGridlineAuto
         chkPrimaryX.Checked = My.Settings.XGridlineVisible
         chkSecondaryX.Checked = My.Settings.XSubGridlineVisible
-        txtPrimaryX.Text = CStr(My.Settings.XGridlineSpacing)
-        txtSecondaryX.Text = CStr(My.Settings.XSubGridlineSpacing)
+        txtPrimaryX.Text = My.Settings.XGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
+        txtSecondaryX.Text = My.Settings.XSubGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
 
         chkGridYAuto.Checked = My.Settings.YGridlineAuto
         chkPrimaryY.Checked = My.Settings.YGridlineVisible
         chkSecondaryY.Checked = My.Settings.YSubGridlineVisible
-        txtPrimaryY.Text = CStr(My.Settings.YGridlineSpacing)
-        txtSecondaryY.Text = CStr(My.Settings.YSubGridlineSpacing)
+        txtPrimaryY.Text = My.Settings.YGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
+        txtSecondaryY.Text = My.Settings.YSubGridlineSpacing.ToString(Globalization.CultureInfo.InvariantCulture)
         ' Setting a check box or text box only raises its handler when the value actually changes.
         ' The colour labels raise nothing, so this draw makes sure the new colours are shown.
         If loaded Then

@@ -163,16 +163,16 @@ Public Class dlgSetDUTSampleRate
             Rate = Double.Parse(RstStr, Globalization.NumberStyles.Any)
             Select Case Rate
                 Case Is >= 1000000
-                    ' The value is set before the unit, so ValueChanged clamps it against the unit
-                    ' still selected.
-                    nupdnSamplerate.Value = (Rate / 1000000)
+                    ' The unit is set before the value, so ValueChanged clamps it against its own
+                    ' unit.
                     cboFreqUnit.Text = "MSa/s"
+                    nupdnSamplerate.Value = (Rate / 1000000)
                 Case Is >= 1000
-                    nupdnSamplerate.Value = (Rate / 1000)
                     cboFreqUnit.Text = "KSa/s"
+                    nupdnSamplerate.Value = (Rate / 1000)
                 Case Else
-                    nupdnSamplerate.Value = CType(Rate, Decimal)
                     cboFreqUnit.Text = "Sa/s"
+                    nupdnSamplerate.Value = CType(Rate, Decimal)
             End Select
         Catch ex As Exception
             ' Parse failures and values outside the control's range (1E-12 to 250000000) all end

@@ -1374,7 +1374,8 @@ Public Class frmSendOutProgress
                             If tmp >= ReadLength * 2 Then vCount = True
                         End If
                         ' tm2 is refreshed whenever bytes arrive. More than 1000 ms without data
-                        ' sets vOutOfCommunication, which ends this section and all later ones.
+                        ' sets vOutOfCommunication, which ends this section and all later ones,
+                        ' and the read is reported as failed.
                         If timeGetTime - tm2 > 1000 Then vOutOfCommunication = True
                         If vCount = False Then AFG.delay(100)
                     Loop Until vCount Or vOutOfCommunication Or ImCancel
@@ -1383,11 +1384,12 @@ Public Class frmSendOutProgress
 
                 Application.DoEvents()
                 'read section finished
-                If Not IsNothing(MyWaveData) And Not ImCancel Then
+                If vOutOfCommunication Then MsgBox("Read Error!", MsgBoxStyle.Critical, "Error")
+                If Not IsNothing(MyWaveData) And Not ImCancel And Not vOutOfCommunication Then
                     ' Each pair of bytes becomes an Int16 sample in BitConverter order, low byte
                     ' first on little-endian Windows. Int(Length / 2) drops an odd trailing byte.
-                    ' On cancel or with no data, WaveData is left as passed in, and
-                    ' btnImport_Click then pastes nothing.
+                    ' On cancel, a read that stopped for want of data, or with no data, WaveData
+                    ' is left as passed in, and btnImport_Click then pastes nothing.
                     ReDim WaveData(Int(MyWaveData.Length / 2) - 1)
                     For ii = 0 To UBound(WaveData)
                         WaveData(ii) = BitConverter.ToInt16(MyWaveData, ii * 2)
@@ -1663,7 +1665,8 @@ Public Class frmSendOutProgress
 
                 Application.DoEvents()
                 'read section finished
-                If Not IsNothing(MyWaveData) And Not ImCancel Then
+                If vOutOfCommunication Then MsgBox("Read Error!", MsgBoxStyle.Critical, "Error")
+                If Not IsNothing(MyWaveData) And Not ImCancel And Not vOutOfCommunication Then
                     ReDim WaveData(Int(MyWaveData.Length / 2) - 1)
                     For ii = 0 To UBound(WaveData)
                         WaveData(ii) = BitConverter.ToInt16(MyWaveData, ii * 2)
