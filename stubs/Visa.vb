@@ -75,8 +75,9 @@ Namespace Ivi.Visa
 
     Public NotInheritable Class NativeErrorCode
         Friend Const ResourceNotFound As Integer = &HBFFF0011
+        Friend Const ConnectionLost As Integer = &HBFFF00A6
         Public Shared Function GetMacroNameFromStatusCode(code As Integer) As String
-            Return If(code = ResourceNotFound, "VI_ERROR_RSRC_NFOUND", "0x" & code.ToString("X8"))
+            Return If(code = ResourceNotFound, "VI_ERROR_RSRC_NFOUND", If(code = ConnectionLost, "VI_ERROR_CONN_LOST", "0x" & code.ToString("X8")))
         End Function
     End Class
 
@@ -233,7 +234,8 @@ Namespace NationalInstruments.Visa
     ''' <summary>
     ''' The connection to one resource, also used by NI4882.vb. A read that does not complete within
     ''' Timeout milliseconds raises IOTimeoutException; an unmapped or unreachable name raises
-    ''' NativeVisaException (VI_ERROR_RSRC_NFOUND).
+    ''' NativeVisaException (VI_ERROR_RSRC_NFOUND), and so does a connection the instrument closed
+    ''' (VI_ERROR_CONN_LOST).
     ''' </summary>
     Friend Class Link
         Public Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
@@ -267,7 +269,11 @@ Namespace NationalInstruments.Visa
         End Sub
 
         Public Sub Send(data As Byte())
-            sock.Send(data)
+            Try
+                sock.Send(data)
+            Catch ex As SocketException
+                Throw New NativeVisaException(NativeErrorCode.ConnectionLost, ex.Message)
+            End Try
         End Sub
 
         ''' <summary>
@@ -288,8 +294,12 @@ Namespace NationalInstruments.Visa
                 Dim wait = deadline - Environment.TickCount
                 If wait <= 0 OrElse Not sock.Poll(wait * 1000, SelectMode.SelectRead) Then Throw New IOTimeoutException()
                 Dim buf(65535) As Byte
-                Dim got = sock.Receive(buf)
-                If got = 0 Then Throw New IOException("The instrument closed the connection.")
+                Dim got = 0
+                Try
+                    got = sock.Receive(buf)
+                Catch ex As SocketException
+                End Try
+                If got = 0 Then Throw New NativeVisaException(NativeErrorCode.ConnectionLost, "The instrument closed the connection.")
                 pending.AddRange(New ArraySegment(Of Byte)(buf, 0, got))
             Loop
         End Function

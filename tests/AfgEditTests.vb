@@ -372,6 +372,19 @@ Public Class AfgEditTests
                       Assert.True(XGridlineAuto And Global.AFGWaveform.My.MySettings.Default.XGridlineAuto)
                       Assert.Equal(409.6, Global.AFGWaveform.My.MySettings.Default.XGridlineSpacing)
                   End Sub)
+        ' Under a culture with a decimal comma, OK keeps the spacing the dialog showed.
+        Dim culture = Run(main, Function() Threading.Thread.CurrentThread.CurrentCulture)
+        Try
+            d = Dialog(Of dlgGridlines)(main, Sub()
+                                                  Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                                                  main.GridlinesToolStripMenuItem.PerformClick()
+                                              End Sub)
+            Run(d, Sub() d.OK_Button.PerformClick())
+            Closed(d)
+        Finally
+            Run(main, Sub() Threading.Thread.CurrentThread.CurrentCulture = culture)
+        End Try
+        Run(main, Sub() Assert.Equal(409.6, Global.AFGWaveform.My.MySettings.Default.XGridlineSpacing))
     End Sub
 
     <Fact>
@@ -402,6 +415,11 @@ Public Class AfgEditTests
                    Assert.Equal(FormatNumber(2000, 2, , , TriState.True), main.MeasFreq.Text)
                    Assert.Equal("0.500", main.MeasPeriod.Text)
                    main.ExpAmpVpp.Text = "2"
+                   Assert.Equal(FormatNumber(100 / 32767, 1, , , TriState.True), main.MeasHi.Text)
+                   ' A lone "." or "-", as typing begins, leaves the readouts as they were.
+                   main.ExpFreq.Text = "."
+                   main.ExpAmpVpp.Text = "-"
+                   Assert.Equal("0.500", main.MeasPeriod.Text)
                    Assert.Equal(FormatNumber(100 / 32767, 1, , , TriState.True), main.MeasHi.Text)
                End Sub)
     End Sub

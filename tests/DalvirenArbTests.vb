@@ -73,6 +73,17 @@ Public Class DalvirenArbTests
             End Try
             WaitUntil(main, Function() main.oConn.bDevConnected)
             Assert.Equal(idns + 1, inst.Received.Count(Function(c) c = "*IDN?"))
+            ' Without the editor the failure is shown and the connection is opened again.
+            Dim exe = IO.Path.Combine(Application.StartupPath, "DALVIREN Arbitrary Waveform.exe")
+            IO.File.Move(exe, exe & ".away")
+            Try
+                Run(main, Sub() main.EditWaveformToolStripMenuItem.PerformClick())
+            Finally
+                IO.File.Move(exe & ".away", exe)
+            End Try
+            SyncLock Messages : Assert.Contains(Messages, Function(m) m.StartsWith("Cannot find ArbitraryWaveform Editor!")) : End SyncLock
+            WaitUntil(main, Function() inst.Received.Count(Function(c) c = "*IDN?") = idns + 2)
+            Run(main, Sub() Assert.True(main.oConn.bDevConnected))
         End Using
     End Sub
 

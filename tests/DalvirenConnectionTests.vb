@@ -190,6 +190,38 @@ Public Class DalvirenConnectionTests
     End Sub
 
     <Fact>
+    Public Sub ALostInstrumentIsReportedWithItsErrorAndConfigGoesBackToTheDialog()
+        Using inst As New Instrument("DALVIREN,DALVIREN-3300,SN2290,4.11.020", String.Join(vbLf, ":SYST:CONF?=CONT", "*OPC?=1", "FUNC?=SQU", ":CURRent:LIMit:PEAK:MODE?=0", ":CURRent:LIMit:RMS:MODE?=0",
+                                                          ":VOLT? MIN=0", ":VOLT? MAX=300", ":VOLT?=120.5", ":VOLT:OFFS? MIN=-424", ":VOLT:OFFS? MAX=424"))
+            inst.Route("ASRL3::INSTR")
+            Dim conn = OpenDialog("ASRL3::INSTR")
+            Run(conn, Sub() Click(conn, "btnOK"))
+            Dim main = Find(Of MainForm1)()
+            Activate(main)
+            inst.Dispose()
+            ' The instrument is gone once its port refuses a connection.
+            WaitUntil(conn, Function()
+                                Try
+                                    Using c As New TcpClient("127.0.0.1", inst.Port)
+                                    End Using
+                                    Return False
+                                Catch ex As SocketException
+                                    Return True
+                                End Try
+                            End Function)
+            Run(main, Sub() main.btnReload.PerformClick())
+            SyncLock Messages
+                Assert.Contains(vbCrLf & vbTab & "Error code: -1073807194" & vbCrLf & vbTab & "Error name: VI_ERROR_CONN_LOST" & vbCrLf, Messages)
+            End SyncLock
+            ' Disconnected, the window's config button goes back to the connection dialog, and the program goes on.
+            Activate(main)
+            Run(main, Sub() main.btnConnCfg.PerformClick())
+            WaitUntil(conn, Function() conn.Visible AndAlso main.IsDisposed)
+            Run(conn, Sub() Assert.False(conn.IsDisposed))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OkWithADalviren002IdentityOpensMainFormGscWithTheFirmwareVersion()
         Using inst As New Instrument("DALVIREN,DALVIREN-002,SN0007,3.12.001", "FUNC?=TRI" & vbLf & "FREQ?=50")
             inst.Route("ASRL3::INSTR")

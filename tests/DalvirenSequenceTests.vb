@@ -285,6 +285,26 @@ Public Class DalvirenSequenceTests
     End Sub
 
     <Fact>
+    Public Sub ASequenceTheInstrumentDoesNotSendIsReportedAndTheSessionKeepsItsSettings()
+        Using inst As New Instrument(answers:=":MODE?=AC-INT" & vbLf & Common)
+            inst.Route("ASRL7::INSTR")
+            Dim main = Connect("ASRL7::INSTR")
+            Dim timeout = Run(main, Function() main.oConn.dev488.TimeoutMilliseconds)
+            SyncLock Answers : Answers.Enqueue(DialogResult.Yes) : End SyncLock
+            Run(main, Sub() main.TabControl1.SelectedIndex = 1)
+            WaitUntil(main, Function()
+                                SyncLock Messages
+                                    Return Messages.Any(Function(m) m.StartsWith("Query Error under current condiction."))
+                                End SyncLock
+                            End Function)
+            Run(main, Sub()
+                          Assert.Equal(timeout, main.oConn.dev488.TimeoutMilliseconds)
+                          Assert.True(main.oConn.dev488.TerminationCharacterEnabled)
+                      End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SwControlSendsTheStepsAndTheRunKeysAndTriggerSettingsReachTheInstrument()
         Using inst = StartInstrument("AC-INT")
             Dim main = Connect("ASRL7::INSTR")
