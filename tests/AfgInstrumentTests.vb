@@ -82,4 +82,24 @@ Public Class AfgInstrumentTests
             End Using
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ImportThatGetsNoDataFromTheInstrumentIsReportedAndPastesNothing()
+        Using inst As New Instrument(Identity)
+            Start()
+            inst.Route(Run(main, Function() VISA_Name))
+            Dim pts = Run(main, Function() ActiveForm1.Pts.ToArray())
+            Post(main, Sub() main.ImportAFGToolStripButton.PerformClick())
+            Dim import = Find(Of frmSendOutProgress)()
+            Post(import, Sub() import.btnImport.PerformClick())
+            WaitUntil(main, Function()
+                                SyncLock Messages
+                                    Return Messages.Contains("Read Error!")
+                                End SyncLock
+                            End Function)
+            Assert.Contains(inst.Received, Function(c) c.Contains("DATA:READ 0,"))
+            WaitUntil(main, Function() Not import.Visible)
+            Assert.Equal(pts, Run(main, Function() ActiveForm1.Pts.ToArray()))
+        End Using
+    End Sub
 End Class
