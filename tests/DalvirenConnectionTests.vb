@@ -16,6 +16,12 @@ Public Class DalvirenConnectionTests
         Return Ctl(Of ListBox)(conn, "availableResourcesListBox").Items.Cast(Of String).ToArray()
     End Function
 
+    ''' <summary>A DALVIREN-3300 that answers the configuration and basic-setting queries MainForm1 reads first.</summary>
+    Private Function SettingsInstrument() As Instrument
+        Return New Instrument("DALVIREN,DALVIREN-3300,SN2290,4.11.020", String.Join(vbLf, ":SYST:CONF?=CONT", "*OPC?=1", "FUNC?=SQU", ":CURRent:LIMit:PEAK:MODE?=0", ":CURRent:LIMit:RMS:MODE?=0",
+                                                                        ":VOLT? MIN=0", ":VOLT? MAX=300", ":VOLT?=120.5", ":VOLT:OFFS? MIN=-424", ":VOLT:OFFS? MAX=424"))
+    End Function
+
     Private Sub Click(f As Form, button As String)
         Ctl(Of Button)(f, button).PerformClick()
     End Sub
@@ -163,8 +169,7 @@ Public Class DalvirenConnectionTests
 
     <Fact>
     Public Sub OkOpensMainForm1WhichReadsTheConfigurationAndTheBasicSettings()
-        Using inst As New Instrument("DALVIREN,DALVIREN-3300,SN2290,4.11.020", String.Join(vbLf, ":SYST:CONF?=CONT", "*OPC?=1", "FUNC?=SQU", ":CURRent:LIMit:PEAK:MODE?=0", ":CURRent:LIMit:RMS:MODE?=0",
-                                                          ":VOLT? MIN=0", ":VOLT? MAX=300", ":VOLT?=120.5", ":VOLT:OFFS? MIN=-424", ":VOLT:OFFS? MAX=424"))
+        Using inst = SettingsInstrument()
             inst.Route("ASRL3::INSTR")
             Dim conn = OpenDialog("")
             Run(conn, Sub()
@@ -191,8 +196,7 @@ Public Class DalvirenConnectionTests
 
     <Fact>
     Public Sub ALostInstrumentIsReportedWithItsErrorAndConfigGoesBackToTheDialog()
-        Using inst As New Instrument("DALVIREN,DALVIREN-3300,SN2290,4.11.020", String.Join(vbLf, ":SYST:CONF?=CONT", "*OPC?=1", "FUNC?=SQU", ":CURRent:LIMit:PEAK:MODE?=0", ":CURRent:LIMit:RMS:MODE?=0",
-                                                          ":VOLT? MIN=0", ":VOLT? MAX=300", ":VOLT?=120.5", ":VOLT:OFFS? MIN=-424", ":VOLT:OFFS? MAX=424"))
+        Using inst = SettingsInstrument()
             inst.Route("ASRL3::INSTR")
             Dim conn = OpenDialog("ASRL3::INSTR")
             Run(conn, Sub() Click(conn, "btnOK"))
