@@ -15,13 +15,22 @@ Public Module Ui
     Public Const Bound As Integer = 90
     Private watcher As Thread
     Private host As Control
+    ''' <summary>Programs started whose entry point has not returned.</summary>
+    Private running As Integer
 
     ''' <summary>
     ''' Runs a program's entry point, as its start does, on the one UI thread: Mono's X11 windows deadlock when two
     ''' threads run message loops at once.
     ''' </summary>
     Public Sub StartProgram(asm As Assembly, ParamArray args() As String)
-        UiThread().BeginInvoke(Sub() asm.EntryPoint.Invoke(Nothing, New Object() {args}))
+        Interlocked.Increment(running)
+        UiThread().BeginInvoke(Sub()
+                                   Try
+                                       asm.EntryPoint.Invoke(Nothing, New Object() {args})
+                                   Finally
+                                       Interlocked.Decrement(running)
+                                   End Try
+                               End Sub)
     End Sub
 
     ''' <summary>Creates a window on the UI thread and shows it.</summary>
@@ -37,6 +46,10 @@ Public Module Ui
         If host Is Nothing Then
             Dim ready As New ManualResetEvent(False)
             Dim th As New Thread(Sub()
+                                     ' An exception a program's handler leaves is printed and the thread goes on, as the exception
+                                     ' dialog's Continue does; without a handler Mono closes every window on the thread, the
+                                     ' running test's and the other program's too.
+                                     AddHandler Application.ThreadException, Sub(s, e) Console.WriteLine(e.Exception)
                                      host = New Control  ' no window of its own, so Application.Exit leaves it
                                      Dim h = host.Handle
                                      ready.Set()
@@ -121,6 +134,25 @@ Public Module Ui
         Next
         Dim until = Date.Now.AddSeconds(10)
         Do While OpenForms().Any() AndAlso Date.Now < until
+            Thread.Sleep(100)
+        Loop
+        ' A program's loop that outlived its windows is ended, so the next start runs afresh and shows its window:
+        ' Mono posts no quit when the main window goes while another loop's context is current, and posts a later
+        ' quit to the loop's main window, gone by then, unless the context holds none.
+        until = Date.Now.AddSeconds(Bound)
+        Dim ask = Date.Now.AddSeconds(2)
+        Do While running > 0 AndAlso Date.Now < until
+            If Date.Now > ask Then
+                host.BeginInvoke(Sub()
+                                     If OpenForms().Any() Then Return
+                                     Dim mwf = GetType(Application).GetNestedType("MWFThread", BindingFlags.NonPublic)
+                                     Dim current = mwf.GetProperty("Current", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing)
+                                     Dim context = CType(mwf.GetProperty("Context", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(current), ApplicationContext)
+                                     If context IsNot Nothing Then context.MainForm = Nothing
+                                     Application.ExitThread()
+                                 End Sub)
+                ask = Date.Now.AddSeconds(2)
+            End If
             Thread.Sleep(100)
         Loop
         ' A path or answer a test queued for a dialog that never came must not answer the next test's dialog.
