@@ -33,7 +33,7 @@ import sys, xml.etree.ElementTree as E
 a = E.parse(sys.argv[1]).getroot().find("assembly")
 for t in a.iter("test"):  # the failures again at the end, where a shortened log still shows them
     if t.get("result") == "Fail":
-        print("FAILED", t.get("name"), (t.findtext("failure/message") or "").strip().splitlines()[0][:300])
+        print("FAILED", t.get("name"), (t.findtext("failure/message") or "").strip().partition("\n")[0][:300])
 print(f"{a.get('passed')} passed, {a.get('failed')} failed, {a.get('skipped')} skipped")
 sys.exit(1 if int(a.get("failed")) or int(a.get("errors", "0")) or a.get("total") == "0" else 0)
 PY
